@@ -285,8 +285,8 @@ Partial Public Class FRMXXSEDE
         Try
             ' The address comes from the view's current row and uses the same append rule and "; "
             ' separator as cmdAggiungi_Click.
-            If oCleWmai.IndirizzoPresente(NTSCStr(grvConto.SOLNONEXGetCurrentDataRow()("xx_email")), edAggiunti.text.Split(";"c)) Then
-                edAggiunti.text += NTSCStr(grvConto.SOLNONEXGetCurrentDataRow()("xx_email")) & "; "
+            If oCleWmai.IndirizzoPresente(NTSCStr(grvConto.NTSGetCurrentDataRow()("xx_email")), edAggiunti.text.Split(";"c)) Then
+                edAggiunti.text += NTSCStr(grvConto.NTSGetCurrentDataRow()("xx_email")) & "; "
             End If
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
@@ -295,8 +295,8 @@ Partial Public Class FRMXXSEDE
 
     Public Overridable Sub grvOperat_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grvOperat.DoubleClick
         Try
-            If oCleWmai.IndirizzoPresente(NTSCStr(grvOperat.SOLNONEXGetCurrentDataRow()("og_email")), edAggiunti.text.Split(";"c)) Then
-                edAggiunti.text += NTSCStr(grvOperat.SOLNONEXGetCurrentDataRow()("og_email")) & "; "
+            If oCleWmai.IndirizzoPresente(NTSCStr(grvOperat.NTSGetCurrentDataRow()("og_email")), edAggiunti.text.Split(";"c)) Then
+                edAggiunti.text += NTSCStr(grvOperat.NTSGetCurrentDataRow()("og_email")) & "; "
             End If
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
@@ -305,8 +305,8 @@ Partial Public Class FRMXXSEDE
 
     Public Overridable Sub grvLead_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles grvLead.DoubleClick
         Try
-            If oCleWmai.IndirizzoPresente(NTSCStr(grvLead.SOLNONEXGetCurrentDataRow()("xx_email1")), edAggiunti.text.Split(";"c)) Then
-                edAggiunti.text += NTSCStr(grvLead.SOLNONEXGetCurrentDataRow()("xx_email1")) & "; "
+            If oCleWmai.IndirizzoPresente(NTSCStr(grvLead.NTSGetCurrentDataRow()("xx_email1")), edAggiunti.text.Split(";"c)) Then
+                edAggiunti.text += NTSCStr(grvLead.NTSGetCurrentDataRow()("xx_email1")) & "; "
             End If
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)

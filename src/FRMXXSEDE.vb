@@ -20,7 +20,7 @@ Partial Public Class FRMXXSEDE
 #Region "Dichiarazioni"
 
        Public strAnno As String
-       Public oPar As CLDP.CLE__CLDP
+       Public oPar As CLE__CLDP
        Public oCleWmai As CLEXXWMAI
        ''' <summary>
        ''' The three tables and their binding sources are created with the form, so code that
@@ -52,54 +52,54 @@ Partial Public Class FRMXXSEDE
        End Sub
 
 #Region "Designer"
-       Public WithEvents tsControl As CLFR.SOLNONEXTabControl
-       Public WithEvents tsOperat As CLFR.SOLNONEXTabPage
-       Public WithEvents lbOperat As CLFR.SOLNONEXLabel
-       Public WithEvents tsConto As CLFR.SOLNONEXTabPage
-       Public WithEvents tsLead As CLFR.SOLNONEXTabPage
-       Public WithEvents lbCognome As CLFR.SOLNONEXLabel
-       Public WithEvents lbNome As CLFR.SOLNONEXLabel
-       Public WithEvents ckOttimistico As CLFR.SOLNONEXCheckBox
-       Public WithEvents grvOperat As CLFR.SOLNONEXGridView
-       Public WithEvents grOperat As CLFR.SOLNONEXGrid
-       Public WithEvents lbNomeConto As CLFR.SOLNONEXLabel
-       Public WithEvents lbCognomeConto As CLFR.SOLNONEXLabel
-       Public WithEvents lbConto As CLFR.SOLNONEXLabel
-       Public WithEvents lbLead As CLFR.SOLNONEXLabel
-       Public WithEvents lbNomeLead As CLFR.SOLNONEXLabel
-       Public WithEvents lbCognomeLead As CLFR.SOLNONEXLabel
-       Public WithEvents grConto As CLFR.SOLNONEXGrid
-       Public WithEvents grvConto As CLFR.SOLNONEXGridView
-       Public WithEvents lbDesconto As CLFR.SOLNONEXLabel
-       Public WithEvents edConto As SOLNONEXTextBoxNum
-       Public WithEvents lbDesLead As CLFR.SOLNONEXLabel
-       Public WithEvents edLead As SOLNONEXTextBoxNum
-       Public WithEvents grLead As CLFR.SOLNONEXGrid
-       Public WithEvents grvLead As CLFR.SOLNONEXGridView
-       Public WithEvents pnLead As CLFR.SOLNONEXPanel
-       Public WithEvents pnConto As CLFR.SOLNONEXPanel
-       Public WithEvents pnOperat As CLFR.SOLNONEXPanel
-       Public WithEvents edNome As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents edCognome As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents edOperat As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents edNomeConto As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents edCognomeConto As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents edNomeLead As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents edCognomeLead As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents cmdDeseleziona As CLFR.SOLNONEXButton
-       Public WithEvents cmdSeleziona As CLFR.SOLNONEXButton
-       Public WithEvents lbDesRuoloLead As CLFR.SOLNONEXLabel
-       Public WithEvents edRuoloLead As SOLNONEXTextBoxStr
-       Public WithEvents lbRuoloLead As CLFR.SOLNONEXLabel
-       Public WithEvents lbDesRuoloCont As CLFR.SOLNONEXLabel
-       Public WithEvents edRuoloCont As SOLNONEXTextBoxStr
-       Public WithEvents lbRuoloCont As CLFR.SOLNONEXLabel
-       Public WithEvents lbDesRuoloOp As CLFR.SOLNONEXLabel
-       Public WithEvents edRuoloOp As SOLNONEXTextBoxStr
-       Public WithEvents lbRuoloOp As CLFR.SOLNONEXLabel
-       Public WithEvents pnContoTop As CLFR.SOLNONEXPanel
-       Public WithEvents pnLeadTop As CLFR.SOLNONEXPanel
-       Public WithEvents pnOperatTop As CLFR.SOLNONEXPanel
+       Public WithEvents tsControl As NTSTabControl
+       Public WithEvents tsOperat As NTSTabPage
+       Public WithEvents lbOperat As NTSLabel
+       Public WithEvents tsConto As NTSTabPage
+       Public WithEvents tsLead As NTSTabPage
+       Public WithEvents lbCognome As NTSLabel
+       Public WithEvents lbNome As NTSLabel
+       Public WithEvents ckOttimistico As NTSCheckBox
+       Public WithEvents grvOperat As NTSGridView
+       Public WithEvents grOperat As NTSGrid
+       Public WithEvents lbNomeConto As NTSLabel
+       Public WithEvents lbCognomeConto As NTSLabel
+       Public WithEvents lbConto As NTSLabel
+       Public WithEvents lbLead As NTSLabel
+       Public WithEvents lbNomeLead As NTSLabel
+       Public WithEvents lbCognomeLead As NTSLabel
+       Public WithEvents grConto As NTSGrid
+       Public WithEvents grvConto As NTSGridView
+       Public WithEvents lbDesconto As NTSLabel
+       Public WithEvents edConto As NTSTextBoxNum
+       Public WithEvents lbDesLead As NTSLabel
+       Public WithEvents edLead As NTSTextBoxNum
+       Public WithEvents grLead As NTSGrid
+       Public WithEvents grvLead As NTSGridView
+       Public WithEvents pnLead As NTSPanel
+       Public WithEvents pnConto As NTSPanel
+       Public WithEvents pnOperat As NTSPanel
+       Public WithEvents edNome As NTSTextBoxStr
+       Public WithEvents edCognome As NTSTextBoxStr
+       Public WithEvents edOperat As NTSTextBoxStr
+       Public WithEvents edNomeConto As NTSTextBoxStr
+       Public WithEvents edCognomeConto As NTSTextBoxStr
+       Public WithEvents edNomeLead As NTSTextBoxStr
+       Public WithEvents edCognomeLead As NTSTextBoxStr
+       Public WithEvents cmdDeseleziona As NTSButton
+       Public WithEvents cmdSeleziona As NTSButton
+       Public WithEvents lbDesRuoloLead As NTSLabel
+       Public WithEvents edRuoloLead As NTSTextBoxStr
+       Public WithEvents lbRuoloLead As NTSLabel
+       Public WithEvents lbDesRuoloCont As NTSLabel
+       Public WithEvents edRuoloCont As NTSTextBoxStr
+       Public WithEvents lbRuoloCont As NTSLabel
+       Public WithEvents lbDesRuoloOp As NTSLabel
+       Public WithEvents edRuoloOp As NTSTextBoxStr
+       Public WithEvents lbRuoloOp As NTSLabel
+       Public WithEvents pnContoTop As NTSPanel
+       Public WithEvents pnLeadTop As NTSPanel
+       Public WithEvents pnOperatTop As NTSPanel
 
 #Region "Inizializzazione Componenti W.F."
 
@@ -122,43 +122,43 @@ Partial Public Class FRMXXSEDE
            MyBase.Dispose(disposing)
        End Sub
 
-       Public WithEvents pnGrid As CLFR.SOLNONEXPanel
-       Public WithEvents pnBottom As CLFR.SOLNONEXPanel
-       Public WithEvents pnRight As CLFR.SOLNONEXPanel
-       Public WithEvents lbAggiunti As CLFR.SOLNONEXLabel
-       Public WithEvents edAggiunti As CLFR.SOLNONEXTextBoxStr
-       Public WithEvents cmdConferma As CLFR.SOLNONEXButton
-       Public WithEvents cmdAggiungi As CLFR.SOLNONEXButton
-       Public WithEvents cmdAnnulla As CLFR.SOLNONEXButton
-       Public WithEvents cmdRicerca As CLFR.SOLNONEXButton
+       Public WithEvents pnGrid As NTSPanel
+       Public WithEvents pnBottom As NTSPanel
+       Public WithEvents pnRight As NTSPanel
+       Public WithEvents lbAggiunti As NTSLabel
+       Public WithEvents edAggiunti As NTSTextBoxStr
+       Public WithEvents cmdConferma As NTSButton
+       Public WithEvents cmdAggiungi As NTSButton
+       Public WithEvents cmdAnnulla As NTSButton
+       Public WithEvents cmdRicerca As NTSButton
 
        ''' <summary>
        ''' The grid columns are also created with the form, so every column reference can be used
        ''' as soon as the form is constructed.
        ''' </summary>
-       Public WithEvents og_email As New CLFR.SOLNONEXGridColumn
-       Public WithEvents og_coperat As New CLFR.SOLNONEXGridColumn
-       Public WithEvents og_descont As New CLFR.SOLNONEXGridColumn
-       Public WithEvents og_descont2 As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_email As New CLFR.SOLNONEXGridColumn
-       Public WithEvents an_conto As New CLFR.SOLNONEXGridColumn
-       Public WithEvents an_descr1 As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_descont As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_descont2 As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_email1 As New CLFR.SOLNONEXGridColumn
-       Public WithEvents le_codlead As New CLFR.SOLNONEXGridColumn
-       Public WithEvents le_descr1 As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_descontle As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_descont2le As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_selle As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_sel As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_selan As New CLFR.SOLNONEXGridColumn
-       Public WithEvents og_codruaz As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_desruaz As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_desruazl As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_desruazc As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_codruaz As New CLFR.SOLNONEXGridColumn
-       Public WithEvents xx_codruaz2 As New CLFR.SOLNONEXGridColumn
+       Public WithEvents og_email As New NTSGridColumn
+       Public WithEvents og_coperat As New NTSGridColumn
+       Public WithEvents og_descont As New NTSGridColumn
+       Public WithEvents og_descont2 As New NTSGridColumn
+       Public WithEvents xx_email As New NTSGridColumn
+       Public WithEvents an_conto As New NTSGridColumn
+       Public WithEvents an_descr1 As New NTSGridColumn
+       Public WithEvents xx_descont As New NTSGridColumn
+       Public WithEvents xx_descont2 As New NTSGridColumn
+       Public WithEvents xx_email1 As New NTSGridColumn
+       Public WithEvents le_codlead As New NTSGridColumn
+       Public WithEvents le_descr1 As New NTSGridColumn
+       Public WithEvents xx_descontle As New NTSGridColumn
+       Public WithEvents xx_descont2le As New NTSGridColumn
+       Public WithEvents xx_selle As New NTSGridColumn
+       Public WithEvents xx_sel As New NTSGridColumn
+       Public WithEvents xx_selan As New NTSGridColumn
+       Public WithEvents og_codruaz As New NTSGridColumn
+       Public WithEvents xx_desruaz As New NTSGridColumn
+       Public WithEvents xx_desruazl As New NTSGridColumn
+       Public WithEvents xx_desruazc As New NTSGridColumn
+       Public WithEvents xx_codruaz As New NTSGridColumn
+       Public WithEvents xx_codruaz2 As New NTSGridColumn
 
 #End Region
 

@@ -18,8 +18,9 @@ Public Class FRM__ALLE
 	''' list from oCleWmai on Load. Set it before the form loads.
 	''' </summary>
 	Public bAllegati As Boolean = True
+	Public strNomeFile As String = ""
 
-	Public Function Init(ByRef Menu As CLE__MENU, ByRef Param As CLE__CLDP, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
+	Public Function Init(ByRef Menu As CLE__MENU, Optional ByRef Param As CLE__CLDP = Nothing, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
 		oMenu = Menu
 		oApp = oMenu.App
 		oCallParams = Param

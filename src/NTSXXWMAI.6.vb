@@ -13,7 +13,7 @@ Imports DevExpress.XtraGrid.Views.Grid
 Imports SytaVan.CL__STD
 
 Partial Public Class NTSXXWMAI
-	Inherits SOLNONEXUserControl
+	Inherits NTSUserControl
 
 	Public Overridable Sub tlbSalva_ItemClick(ByVal sender As System.Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbSalva.ItemClick
 		
@@ -87,7 +87,7 @@ Partial Public Class NTSXXWMAI
 				End Try
 				
 			ElseIf oCleWmai.lFineThread = 1 Then 'Errore. Ripristino tutto senza chiudere niente e segnalo gli errori.
-				p = AddressOf SOLNONEXMemo
+				p = AddressOf NTSMemo
 				Invoke(p, New Object() {oCleWmai.strLastError})
 				
 				' Errors still queued after the last drain are discarded here, so they are not
@@ -149,10 +149,10 @@ Partial Public Class NTSXXWMAI
 		End Try
 	End Sub
 	
-	Public Overridable Sub SOLNONEXMemo(ByVal oParams As Object)
+	Public Overridable Sub NTSMemo(ByVal oParams As Object)
 		
 		Try
-			oParent.SOLNONEXBigBox(NTSCStr(oParams), oApp.Tr(Me, 130948185232823165,"Si è verificato l'errore:"))
+			oParent.NTSBigBox(NTSCStr(oParams), oApp.Tr(Me, 130948185232823165,"Si è verificato l'errore:"))
 		Catch ex As Exception
 			Dim strError As String = GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile)
 		End Try
@@ -249,7 +249,7 @@ Partial Public Class NTSXXWMAI
 				' Keeps the id of the draft that was loaded.
 				oCleWmai.lBozza = NTSCInt(oCallParams.dPar1)
 				
-				edEm_oggetto.SOLNONEXTextDB = NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_oggetto"))
+				edEm_oggetto.NTSTextDB = NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_oggetto"))
 				
 				'Prendo HTML bozza e lo carico nel controllo di editing
 				If Not IsBis() Then

@@ -9,10 +9,6 @@ Partial Public Class NTSXXWMAI
 
 #Region " Codice generato dalla finestra di progettazione "
 
-    ''' <summary>
-    ''' Returns an icon handle for the file's associated program. Index 0 asks for the first icon.
-    ''' </summary>
-    Declare Auto Function ExtractAssociatedIcon Lib "shell32" (ByVal hInst As IntPtr, ByVal lpIconPath As String, ByRef lpiIcon As Integer) As IntPtr
 
 #End Region
 
