@@ -62,6 +62,7 @@ Partial Public Class NTSXXWMAI
                 oParent.bRemoting, oParent.strRemoteServer, oParent.strRemotePort) Then Exit Sub
 
             oCallParams = Param
+            oPar = Param
 
             ' Setto le opzioni del modulo superiore "CRM"
             oCleWmai.strChildParent = ChildChiamante

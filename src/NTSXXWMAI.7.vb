@@ -200,7 +200,7 @@ Partial Public Class NTSXXWMAI
         End Try
     End Sub
 
-    Overridable Sub wbEmail_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs) Handles wbTmp.DocumentCompleted
+    Overridable Sub wbEmail_DocumentCompleted(ByVal sender As System.Object, ByVal e As System.Windows.Forms.WebBrowserDocumentCompletedEventArgs)
         Try
             If ceEditor.wbEmail.Document.Body.InnerText Is Nothing Then Exit Sub
             ' Automatic sending happens only for "InvitoEvento" calls with the user option

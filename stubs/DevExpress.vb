@@ -883,7 +883,7 @@ Namespace Global.DevExpress.XtraGrid
       If grvMain Is Nothing Then Return
       For Each c As Columns.GridColumn In grvMain.Columns
         Dim dc As DataGridViewColumn
-        If TypeOf c Is IColonnaCheck Then
+        If TypeOf c Is IColonnaCheck AndAlso CType(c, IColonnaCheck).ValoreSi IsNot Nothing Then
           Dim ck As New DataGridViewCheckBoxColumn
           ck.TrueValue = CType(c, IColonnaCheck).ValoreSi
           ck.FalseValue = CType(c, IColonnaCheck).ValoreNo

@@ -495,11 +495,17 @@ Namespace SytaVan
       Document.Body = New NTSHtmlElement(Me)
       Mostra()
       Dim a As New WebBrowserDocumentCompletedEventArgs(New Uri("about:blank"))
-      If IsHandleCreated Then
-        BeginInvoke(New Action(Sub() RaiseEvent DocumentCompleted(Me, a)))
-      Else
+      Dim sc As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
+      If sc Is Nothing Then
         RaiseEvent DocumentCompleted(Me, a)
+      Else
+        sc.Post(Sub() RaiseEvent DocumentCompleted(Me, a), Nothing)
       End If
+    End Sub
+
+    Protected Overrides Sub OnVisibleChanged(ByVal e As EventArgs)
+      MyBase.OnVisibleChanged(e)
+      If Visible Then PerformLayout()
     End Sub
 
     Friend Sub Mostra()
