@@ -14,7 +14,7 @@ Partial Public Class NTSXXWMAI
     ''' </summary>
     Public Overridable Sub cbCodditt_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbCodditt.SelectedValueChanged
         Try
-            If cbCodditt.SelectedValue Is Nothing OrElse TypeOf cbCodditt.SelectedValue Is DataRowView Then Exit Sub
+            If cbCodditt.SelectedValue Is Nothing Then Exit Sub
             strDitta = NTSCStr(cbCodditt.SelectedValue)
             oCleWmai.strDittaCorrente = strDitta
             oParent.DittaCorrente = strDitta

@@ -115,9 +115,25 @@ End Namespace
 Namespace Global.DevExpress.XtraEditors.Repository
   ''' <summary>The editor's settings (Properties).</summary>
   Public Class RepositoryItem
+    Implements ISupportInitialize
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
     Public Property MaxLength As Integer
     Public Property AutoHeight As Boolean = True
-    Public Property Caption As String = ""
+    ''' <summary>The check box whose text the caption is.</summary>
+    Friend Owner As Control
+    Private strCaption As String = ""
+    Public Property Caption As String
+      Get
+        Return strCaption
+      End Get
+      Set(ByVal value As String)
+        strCaption = value
+        If Owner IsNot Nothing Then Owner.Text = value
+      End Set
+    End Property
     Public Property DropDownRows As Integer = 7
     Public Property TextEditStyle As Controls.TextEditStyles
     Public Property BorderStyle As Controls.BorderStyles
@@ -130,6 +146,11 @@ End Namespace
 Namespace Global.DevExpress.XtraEditors
   Public Class PanelControl
     Inherits Panel
+    Implements ISupportInitialize
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
     Public ReadOnly Property Appearance As New Utils.AppearanceObject
     Public ReadOnly Property LookAndFeel As New LookAndFeel.UserLookAndFeel
     Private bsBordo As DevExpress.XtraEditors.Controls.BorderStyles
@@ -150,6 +171,14 @@ Namespace Global.DevExpress.XtraEditors
 
   Public Class SimpleButton
     Inherits Button
+    Public Sub New()
+      Padding = New Padding(0)
+    End Sub
+    ''' <summary>A low button's caption, which the base leaves out, is drawn centred.</summary>
+    Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+      MyBase.OnPaint(e)
+      If Height < 22 Then TextRenderer.DrawText(e.Graphics, Text, Font, ClientRectangle, If(Enabled, ForeColor, SystemColors.GrayText), TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+    End Sub
   End Class
 
   ''' <summary>A text editor: Text and EditValue are the same value.</summary>
@@ -178,6 +207,9 @@ Namespace Global.DevExpress.XtraEditors
   Public Class CheckEdit
     Inherits CheckBox
     Public ReadOnly Property Properties As New Repository.RepositoryItem
+    Public Sub New()
+      Properties.Owner = Me
+    End Sub
     Public Property EditValue As Object
       Get
         Return Checked
@@ -223,6 +255,11 @@ Namespace Global.DevExpress.XtraEditors
         SelectedValue = value
       End Set
     End Property
+    ''' <summary>No change is reported while the list is bound but its ValueMember is not set yet.</summary>
+    Protected Overrides Sub OnSelectedValueChanged(ByVal e As EventArgs)
+      If TypeOf SelectedValue Is DataRowView Then Return
+      MyBase.OnSelectedValueChanged(e)
+    End Sub
     Protected Overrides Sub OnDrawItem(ByVal e As DrawItemEventArgs)
       If e.Index < 0 Then Return
       Dim a As New ListBoxDrawItemEventArgs(GetItemText(Items(e.Index)), e.Graphics, e.Bounds)
@@ -235,6 +272,11 @@ Namespace Global.DevExpress.XtraEditors
 
   Public Class ListBoxControl
     Inherits ListBox
+    Implements ISupportInitialize
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
   End Class
 
   Public Class XtraForm
@@ -278,6 +320,11 @@ Namespace Global.DevExpress.XtraTab
 
   Public Class XtraTabControl
     Inherits TabControl
+    Implements ISupportInitialize
+    Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+    End Sub
+    Public Sub EndInit() Implements ISupportInitialize.EndInit
+    End Sub
     Public Shadows ReadOnly Property TabPages As XtraTabPageCollection
       Get
         Return New XtraTabPageCollection(Me)
@@ -671,7 +718,18 @@ Namespace Global.DevExpress.XtraGrid.Columns
     Inherits Component
     Public Property Name As String = ""
     Public Property FieldName As String = ""
-    Public Property Caption As String = ""
+    ''' <summary>The check box whose text the caption is.</summary>
+    Friend Owner As Control
+    Private strCaption As String = ""
+    Public Property Caption As String
+      Get
+        Return strCaption
+      End Get
+      Set(ByVal value As String)
+        strCaption = value
+        If Owner IsNot Nothing Then Owner.Text = value
+      End Set
+    End Property
     Public Property Visible As Boolean = True
     Public Property VisibleIndex As Integer
     Public Property Width As Integer = 75

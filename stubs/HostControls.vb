@@ -195,10 +195,6 @@ Namespace SytaVan
       MyBase.OnCheckedChanged(e)
     End Sub
 
-    Protected Overrides Sub OnParentChanged(ByVal e As EventArgs)
-      MyBase.OnParentChanged(e)
-      If Properties.Caption <> "" Then Text = Properties.Caption
-    End Sub
   End Class
 
   Public Class NTSComboBox

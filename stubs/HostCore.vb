@@ -59,6 +59,7 @@ Namespace SytaVan
       o.Ditta = Valore(d, "Ditta", "")
       o.User.Nome = Valore(d, "User", "")
       o.Dir = Path.GetFullPath(Path.Combine(strBase, Valore(d, "Dir", ".")))
+      Directory.CreateDirectory(o.Dir)
       o.ServerDir = o.Dir
       o.NetDir = o.Dir
       o.ChildImageDir = Path.Combine(o.Dir, "Images")
