@@ -236,8 +236,12 @@ Namespace BEXXWMAI
           oApp.MsgBoxErr(oApp.Tr(Me, 131100000000000301, "Invio e-mail fallito:") & vbCrLf & strLastError)
           Return False
         End Try
-        SalvaEmail(oInvio)
-        lBozza = 0
+        Try
+          SalvaEmail(oInvio)
+          lBozza = 0
+        Catch ex As Exception
+          CLN__STD.GestError(ex, Me, oApp.Tr(Me, 131100000000000302, "E-mail inviata ma non salvata"), oApp.InfoError, oApp.ErrorLogFile, True)
+        End Try
         ' The composer closes at once in this mode: its activities are generated here.
         If Not bAttivitGenerate Then ThrowRemoteEvent(New NTSEventArgs("GeneraAttivit", ""))
         Return True

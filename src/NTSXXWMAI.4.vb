@@ -331,6 +331,9 @@ Partial Public Class NTSXXWMAI
                         Tmr.Start()
 
                     Case "Pers"
+                        oCleWmai.LeggiStrutturaDB(dsWmai)
+                        dcWmai.DataSource = dsWmai.Tables("EMAILS")
+                        Bindcontrols()
                         AvvioPersonalizzato(strFirma)
 
                     Case Else
@@ -641,7 +644,7 @@ Partial Public Class NTSXXWMAI
                     End If
                     strFirma = Me.HtmlToText(strFirma)
 
-                    edTesto.Text = strFirma
+                    If edTesto.Text.Trim = "" Then edTesto.Text = strFirma
                 End If
 
             Else

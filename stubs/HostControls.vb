@@ -18,6 +18,26 @@ Namespace SytaVan
     ReadOnly Property NTSProprietaBinding As String
   End Interface
 
+  ''' <summary>Writes a control's value into its bound row at once: the binding is not active
+  ''' before the form is shown, and the code sets fields before that.</summary>
+  Public Module NTSBinding
+    Public Sub ScriviNelDato(ByVal ctl As Control, ByVal oValore As Object)
+      For Each b As Binding In ctl.DataBindings
+        Dim bs As BindingSource = TryCast(b.DataSource, BindingSource)
+        If bs Is Nothing OrElse Not TypeOf bs.Current Is DataRowView Then Continue For
+        Dim dr As DataRow = CType(bs.Current, DataRowView).Row
+        Dim col As DataColumn = dr.Table.Columns(b.BindingMemberInfo.BindingField)
+        If col Is Nothing Then Continue For
+        Dim o As Object = If(oValore, DBNull.Value)
+        If col.DataType IsNot GetType(String) AndAlso CLN__STD.NTSCStr(o).Trim = "" Then o = DBNull.Value
+        Try
+          If Not dr(col).Equals(o) AndAlso CLN__STD.NTSCStr(dr(col)) <> CLN__STD.NTSCStr(o) Then dr(col) = o
+        Catch ex As Exception
+        End Try
+      Next
+    End Sub
+  End Module
+
   Public Class NTSPanel
     Inherits PanelControl
     Public Property NTSActiveTrasparency As Boolean
@@ -79,12 +99,15 @@ Namespace SytaVan
       End Get
       Set(ByVal value As String)
         Text = value
-        For Each b As Binding In DataBindings
-          b.WriteValue()
-        Next
+        ScriviNelDato(Me, value)
         NTSValida()
       End Set
     End Property
+
+    Protected Overrides Sub OnTextChanged(ByVal e As EventArgs)
+      MyBase.OnTextChanged(e)
+      ScriviNelDato(Me, Text)
+    End Sub
 
     ''' <summary>The company of the form that holds the field.</summary>
     Public Function DittaCampo() As String
@@ -203,6 +226,10 @@ Namespace SytaVan
     Public Property NTSDbField As String = "" Implements INTSDbField.NTSDbField
     Public ReadOnly Property NTSProprietaBinding As String = "SelectedValue" Implements INTSDbField.NTSProprietaBinding
     Public Sub NTSSetParam(ByVal strCapt As String)
+    End Sub
+    Protected Overrides Sub OnSelectedValueChanged(ByVal e As EventArgs)
+      MyBase.OnSelectedValueChanged(e)
+      If SelectedValue IsNot Nothing AndAlso Not TypeOf SelectedValue Is DataRowView Then ScriviNelDato(Me, SelectedValue)
     End Sub
   End Class
 

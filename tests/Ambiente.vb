@@ -105,6 +105,15 @@ Public Class Ambiente
   ''' <summary>The messages that reached the SMTP server.</summary>
   Public Shared Function Posta() As String()
     If MailDir = "" Then Return New String() {}
-    Return Directory.GetFiles(Path.Combine(MailDir, "new")).Select(Function(f) File.ReadAllText(f)).ToArray
+    Return Directory.GetFiles(Path.Combine(MailDir, "new")).OrderBy(Function(f) File.GetLastWriteTime(f)).Select(Function(f) Decodifica(File.ReadAllText(f))).ToArray
+  End Function
+
+  ''' <summary>The message with its base64 parts decoded after it.</summary>
+  Private Shared Function Decodifica(ByVal strMail As String) As String
+    Dim sb As New Text.StringBuilder(strMail)
+    For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(strMail, "base64\r?\n(?:[^\r\n]+\r?\n)*?\r?\n((?:[A-Za-z0-9+/=]+\r?\n)+)", Text.RegularExpressions.RegexOptions.IgnoreCase)
+      sb.AppendLine(Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Groups(1).Value.Replace(vbCr, "").Replace(vbLf, ""))))
+    Next
+    Return sb.ToString
   End Function
 End Class
