@@ -644,7 +644,7 @@ Partial Public Class NTSXXWMAI
                     End If
                     strFirma = Me.HtmlToText(strFirma)
 
-                    If edTesto.Text.Trim = "" Then edTesto.Text = strFirma
+                    If oCallParams.ctlPar1 Is Nothing AndAlso Array.IndexOf(New String() {"Rispondi", "RispTutti", "Inoltro", "InvitoEvento", "CaricaEmail", "SpedisciEmail", "Pers"}, oCallParams.strParam) < 0 Then edTesto.Text = strFirma
                 End If
 
             Else

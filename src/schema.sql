@@ -1,6 +1,7 @@
 -- Schema of the e-mail composer (PostgreSQL), in its plainest form: the tables and columns that
--- the entity CLEXXWMAI and the host's ValCodiceDb read or write. Every table has the company
--- (codditt). Text flags hold one character; numbers that are codes are INTEGER.
+-- the entity CLEXXWMAI, the composer's dialogs and the host's ValCodiceDb and zoom read or
+-- write. Every table has the company (codditt). Text flags hold one character; numbers that
+-- are codes are INTEGER.
 
 -- E-mail messages: sent messages, drafts (em_bozza = 'S') and received ones.
 CREATE TABLE IF NOT EXISTS emails (
@@ -166,4 +167,53 @@ CREATE TABLE IF NOT EXISTS opport (
   op_codoppo INTEGER      NOT NULL,
   op_descr   VARCHAR(255),
   PRIMARY KEY (codditt, op_codoppo)
+);
+
+-- Offers (document type "!"), to an account or to a lead.
+CREATE TABLE IF NOT EXISTS offerte (
+  codditt    VARCHAR(12) NOT NULL,
+  of_anno    INTEGER     NOT NULL,
+  of_serie   VARCHAR(3)  NOT NULL DEFAULT ' ',
+  of_numero  INTEGER     NOT NULL,
+  of_vers    INTEGER     NOT NULL DEFAULT 0,
+  of_data    DATE,
+  of_conto   INTEGER     NOT NULL DEFAULT 0,
+  of_lead    INTEGER     NOT NULL DEFAULT 0,
+  PRIMARY KEY (codditt, of_anno, of_serie, of_numero, of_vers)
+);
+
+-- Orders; or_tipork is the order type of the composer's combo (#, $, H, O, Q, R, V, X, Y).
+CREATE TABLE IF NOT EXISTS ordini (
+  codditt    VARCHAR(12) NOT NULL,
+  or_tipork  CHAR(1)     NOT NULL,
+  or_anno    INTEGER     NOT NULL,
+  or_serie   VARCHAR(3)  NOT NULL DEFAULT ' ',
+  or_numord  INTEGER     NOT NULL,
+  or_datord  DATE,
+  or_conto   INTEGER     NOT NULL DEFAULT 0,
+  PRIMARY KEY (codditt, or_tipork, or_anno, or_serie, or_numord)
+);
+
+-- Due dates (document type "@"): one row per instalment of a document of an account.
+CREATE TABLE IF NOT EXISTS scadenze (
+  codditt    VARCHAR(12)   NOT NULL,
+  sc_conto   INTEGER       NOT NULL,
+  sc_anno    INTEGER       NOT NULL,
+  sc_serie   VARCHAR(3)    NOT NULL DEFAULT ' ',
+  sc_numero  INTEGER       NOT NULL,
+  sc_rata    INTEGER       NOT NULL,
+  sc_datsca  DATE,
+  sc_importo NUMERIC(18,2) NOT NULL DEFAULT 0,
+  PRIMARY KEY (codditt, sc_conto, sc_anno, sc_serie, sc_numero, sc_rata)
+);
+
+-- Documents (types A..Z) read by the host's document zoom.
+CREATE TABLE IF NOT EXISTS testmag (
+  codditt    VARCHAR(12) NOT NULL,
+  tm_tipork  VARCHAR(1)  NOT NULL,
+  tm_anno    INTEGER     NOT NULL,
+  tm_serie   VARCHAR(3)  NOT NULL DEFAULT ' ',
+  tm_numdoc  INTEGER     NOT NULL,
+  tm_conto   INTEGER     NOT NULL DEFAULT 0,
+  PRIMARY KEY (codditt, tm_tipork, tm_anno, tm_serie, tm_numdoc)
 );

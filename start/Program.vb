@@ -42,7 +42,7 @@ Public Module Program
     Return oPar
   End Function
 
-  ''' <summary>A child form holding the composer, set up by NTSSetParam as the host does.</summary>
+  ''' <summary>A child form holding the composer, which NTSSetParam sets up when the form loads.</summary>
   Public Function ApriComposizione(ByVal oMenu As CLE__MENU, ByVal oPar As CLE__CLDP) As FRM__CHIL
     Dim frm As New FRM__CHIL
     frm.oMenu = oMenu
@@ -53,7 +53,7 @@ Public Module Program
     ctl.Dock = DockStyle.Fill
     frm.ClientSize = ctl.Size
     frm.Controls.Add(ctl)
-    ctl.NTSSetParam(oMenu, "", oPar.strNomProg, oPar)
+    AddHandler frm.Load, Sub() ctl.NTSSetParam(oMenu, "", oPar.strNomProg, oPar)
     AddHandler frm.Shown, Sub() ctl.ActivatedFirst()
     Return frm
   End Function

@@ -15,12 +15,14 @@ Namespace SytaVan
   Public Class NTSZOOM
     Public strIn As String = ""
     Public oMenu As CLE__MENU
+    ''' <summary>The form the zoom belongs to: its menu when none is set.</summary>
+    Public frmPadre As FRM__CHIL
     ''' <summary>Set by a test to choose without a window: gets the rows, returns the chosen index or -1.</summary>
     Public Shared RispostaTest As Func(Of DataTable, Integer)
 
     Public Function Leggi(ByVal strSql As String, ByVal ParamArray par() As Object) As DataTable
       Dim dt As New DataTable
-      Using cn As New NpgsqlConnection(oMenu.oApp.ConnString)
+      Using cn As New NpgsqlConnection(If(oMenu, frmPadre.oMenu).oApp.ConnString)
         Dim cmd As New NpgsqlCommand(strSql, cn)
         For i As Integer = 0 To par.Length - 1
           cmd.Parameters.AddWithValue("p" & i, par(i))
@@ -85,13 +87,14 @@ Namespace SytaVan
     Public CustomClass As Boolean = False
     Public GctlTipoDoc As String = ""
     Public NTSLastControlFocussed As Control
-    Public ReadOnly NTSZOOM As New NTSZOOM
+    Public ReadOnly NTSZOOM As New NTSZOOM With {.frmPadre = Me}
     Public ReadOnly frmPopup As New NTSFormAlert
     Public ReadOnly frmAuto As New NTSFormAlert
     Public ReadOnly dttSmartArt As New DataTable
     ''' <summary>Files the form asked the system to open.</summary>
     Public Shared FileAperti As New List(Of String)
     Private bEnterComeTab As Boolean = True
+    Private ReadOnly lstBinding As New List(Of Binding)
 
     Public Sub New()
       KeyPreview = True
@@ -175,6 +178,7 @@ Namespace SytaVan
     End Sub
 
     Public Sub NTSFormClearDataBinding(ByVal ctl As Control)
+      lstBinding.Clear()
       For Each c As Control In ctl.Controls
         c.DataBindings.Clear()
         If TypeOf c Is NTSCheckBox Then CType(c, NTSCheckBox).NTSText.DataBindings.Clear()
@@ -182,8 +186,31 @@ Namespace SytaVan
       Next
     End Sub
 
-    ''' <summary>Binds each control's NTSDbField ("TABLE.column") to the binding source.</summary>
+    ''' <summary>Binds each control's NTSDbField ("TABLE.column") to the binding source; a change of
+    ''' the data is shown in the controls at once.</summary>
     Public Sub NTSFormAddDataBinding(ByVal dc As BindingSource, ByVal ctl As Control)
+      Dim dt As DataTable = TryCast(dc.DataSource, DataTable)
+      If dt IsNot Nothing Then AddHandler dt.ColumnChanged, Sub() DatiCambiati(dc, Nothing)
+      AggiungiBinding(dc, ctl)
+      DatiCambiati(dc, Nothing)
+    End Sub
+
+    ''' <summary>Shows the current row's values in the bound controls.</summary>
+    Private Sub DatiCambiati(ByVal sender As Object, ByVal e As EventArgs)
+      Dim drv As DataRowView = TryCast(CType(sender, BindingSource).Current, DataRowView)
+      If drv Is Nothing Then Return
+      For Each b As Binding In lstBinding
+        If b.DataSource IsNot sender OrElse Not drv.Row.Table.Columns.Contains(b.BindingMemberInfo.BindingField) Then Continue For
+        Dim p As Reflection.PropertyInfo = b.Control.GetType.GetProperty(b.PropertyName, Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.DeclaredOnly)
+        If p Is Nothing Then p = GetType(Control).GetProperty(b.PropertyName)
+        If p Is Nothing Then p = GetType(ListControl).GetProperty(b.PropertyName)
+        Dim v As Object = drv(b.BindingMemberInfo.BindingField)
+        If p.PropertyType Is GetType(String) Then v = CLN__STD.NTSCStr(v) Else If TypeOf v Is DBNull Then v = Nothing
+        If Not Object.Equals(p.GetValue(b.Control, Nothing), v) Then p.SetValue(b.Control, v, Nothing)
+      Next
+    End Sub
+
+    Private Sub AggiungiBinding(ByVal dc As BindingSource, ByVal ctl As Control)
       For Each c As Control In ctl.Controls
         Dim b As INTSDbField = TryCast(c, INTSDbField)
         If TypeOf c Is NTSCheckBox Then
@@ -193,9 +220,9 @@ Namespace SytaVan
         If b IsNot Nothing AndAlso b.NTSDbField.Contains(".") Then
           Dim strCol As String = b.NTSDbField.Substring(b.NTSDbField.IndexOf("."c) + 1)
           CType(b, Control).DataBindings.Clear()
-          CType(b, Control).DataBindings.Add(b.NTSProprietaBinding, dc, strCol, True, DataSourceUpdateMode.OnPropertyChanged, "")
+          lstBinding.Add(CType(b, Control).DataBindings.Add(b.NTSProprietaBinding, dc, strCol, True, DataSourceUpdateMode.OnPropertyChanged, ""))
         End If
-        NTSFormAddDataBinding(dc, c)
+        AggiungiBinding(dc, c)
       Next
     End Sub
   End Class

@@ -65,9 +65,10 @@ Public Class Ambiente
   ''' <summary>Opens the composer with the call parameters as the start program does, and shows it.</summary>
   Public Shared Function Apri(ByVal oMenu As CLE__MENU, ByVal ParamArray args() As String) As NTSXXWMAI
     Dim frm As FRM__CHIL = Program.ApriComposizione(oMenu, Program.LeggiParametri(args))
+    Dim ctl As NTSXXWMAI = CType(frm.Controls(0), NTSXXWMAI)
     frm.Show()
     Attendi(300)
-    Return CType(frm.Controls(0), NTSXXWMAI)
+    Return ctl
   End Function
 
   ''' <summary>Lets the UI thread work for the given time.</summary>
