@@ -296,7 +296,7 @@ Partial Public Class NTSXXWMAI
                 If edA.Text.Length <> 0 Then
                     ' Selections are appended, never replacing existing addresses. A ';' is
                     ' added only if the text doesn't already end with one.
-                    If Not edA.Text.Trim.Substring(edA.Text.Length - 1, 1) = ";" Then edA.Text += ";"
+                    If Not edA.Text.Trim.Substring(edA.Text.Trim.Length - 1, 1) = ";" Then edA.Text += ";"
                 End If
                 edA.Text += frmSedi.strSelezionati
             End If
@@ -320,7 +320,7 @@ Partial Public Class NTSXXWMAI
             frmSedi.ShowDialog()
             If frmSedi.bOk Then
                 If edCc.Text.Length <> 0 Then
-                    If Not edCc.Text.Trim.Substring(edCc.Text.Length - 1, 1) = ";" Then edCc.Text += ";"
+                    If Not edCc.Text.Trim.Substring(edCc.Text.Trim.Length - 1, 1) = ";" Then edCc.Text += ";"
                 End If
                 edCc.Text += frmSedi.strSelezionati
             End If
@@ -344,7 +344,7 @@ Partial Public Class NTSXXWMAI
             frmSedi.ShowDialog()
             If frmSedi.bOk Then
                 If edCcn.Text.Trim.Length <> 0 Then
-                    If Not edCcn.Text.Trim.Substring(edCcn.Text.Length - 1, 1) = ";" Then edCcn.Text += ";"
+                    If Not edCcn.Text.Trim.Substring(edCcn.Text.Trim.Length - 1, 1) = ";" Then edCcn.Text += ";"
                 End If
                 edCcn.Text += frmSedi.strSelezionati
             End If

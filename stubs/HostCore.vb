@@ -188,8 +188,10 @@ Namespace SytaVan
       {"CRACT", {"ca_codcrac", "ca_descr"}}, {"TABTACO", {"tb_codtaco", "tb_destaco"}},
       {"TABCAMP", {"tb_codcamp", "tb_descamp"}}, {"OPPORT", {"op_codoppo", "op_descr"}}}
 
-    ''' <summary>Looks the code up in the named table of the company: False when it is not there.</summary>
+    ''' <summary>Looks the code up in the named table of the company: False when it is not there.
+    ''' An empty text code means no code, as the host takes it: accepted with no description.</summary>
     Public Function ValCodiceDb(ByVal strCod As String, ByVal strDitta As String, ByVal strTabella As String, ByVal strTipo As String, Optional ByRef strDescr As String = "", Optional ByRef dttOut As DataTable = Nothing, Optional ByVal s1 As String = "", Optional ByVal s2 As String = "", Optional ByVal s3 As String = "") As Boolean
+      If strTipo = "S" AndAlso CLN__STD.NTSCStr(strCod).Trim = "" Then strDescr = "" : Return True
       If Not TabelleCodici.ContainsKey(strTabella) Then Return False
       Dim col() As String = TabelleCodici(strTabella)
       Dim dt As New DataTable

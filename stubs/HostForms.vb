@@ -156,6 +156,8 @@ Namespace SytaVan
 
     Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
       MyBase.OnKeyDown(e)
+      ' F1 opens the host's help on the program's page: the stand-in says so.
+      If e.KeyCode = Keys.F1 Then CLE__APP.Mostra("Guida: " & Text, MsgBoxStyle.Information)
       If bEnterComeTab AndAlso e.KeyCode = Keys.Enter AndAlso e.Modifiers = Keys.None AndAlso Not (TypeOf ActiveControl Is TextBoxBase AndAlso CType(ActiveControl, TextBoxBase).Multiline) AndAlso Not (TypeOf ActiveControl Is Button) Then
         SelectNextControl(ActiveControl, True, True, True, True)
         e.Handled = True

@@ -30,6 +30,8 @@ Public Class EditorTests
     Assert.StartsWith("Ciao Anna", ctl.edTesto.Text)
     ctl.tlbHtml.PerformClick()
     Assert.True(ctl.ceEditor.Visible)
+    ctl.ceEditor.cmdWinword.PerformClick()
+    Assert.Contains("Ciao <b>Anna</b>", File.ReadAllText(FRM__CHIL.FileAperti.Last))
     ctl.ckEm_prior.Checked = True
     Assert.Equal(Drawing.Color.Gold, ctl.ceEditor.lbSfondo.BackColor)
     ctl.ckEm_prior.Checked = False
