@@ -564,7 +564,8 @@ Partial Public Class NTSXXWMAI
                     If strTemp.Length > 1 Then
                         cbCodditt.SelectedValue = strTemp(1)
                     End If
-                Else
+                ElseIf oCleWmai.lBozza = 0 Then
+                    ' A loaded draft (lBozza) keeps the sender that CaricaEmail selected.
                     Dim dt As DataTable = cbEm_mitt.DataSource
                     For i = 0 To dt.Rows.Count - 1
                         ' The loop does not stop at the first match, so the last sender of the

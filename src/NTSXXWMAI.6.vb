@@ -321,14 +321,15 @@ Partial Public Class NTSXXWMAI
 				End If
 				
 				oCleWmai.strIDMsgEst = NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_idmsgest"))
-				
+				Dim oIndRisp As Object = dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp")
 				Try
 					' quando l'e-mail arriva con indirizzo su richiesta lo mostra nel combo vai.
 					cbEm_indrisp.SelectedValue = NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_mailserver"))
 				Catch ex As Exception
 					cbEm_indrisp.SelectedIndex = 0
 				End Try
-				
+				' The combo writes its value into em_indrisp: the original's reply-to is kept for the reply.
+				dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp") = oIndRisp
 				
 				' Keeps the id of the original e-mail and its server message id for the reply.
 				oCleWmai.lIdMailOrigine = NTSCInt(oCallParams.dPar1)

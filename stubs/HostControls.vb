@@ -21,7 +21,11 @@ Namespace SytaVan
   ''' <summary>Writes a control's value into its bound row at once: the binding is not active
   ''' before the form is shown, and the code sets fields before that.</summary>
   Public Module NTSBinding
+    ''' <summary>The control the binding is showing the data in: as in a real binding, what that
+    ''' control does meanwhile is not written back.</summary>
+    Public ctlMostrato As Control
     Public Sub ScriviNelDato(ByVal ctl As Control, ByVal oValore As Object)
+      If ctl Is ctlMostrato Then Return
       For Each b As Binding In ctl.DataBindings
         Dim bs As BindingSource = TryCast(b.DataSource, BindingSource)
         If bs Is Nothing OrElse Not TypeOf bs.Current Is DataRowView Then Continue For

@@ -208,7 +208,17 @@ Namespace SytaVan
         If p Is Nothing Then p = GetType(ListControl).GetProperty(b.PropertyName)
         Dim v As Object = drv(b.BindingMemberInfo.BindingField)
         If p.PropertyType Is GetType(String) Then v = CLN__STD.NTSCStr(v) Else If TypeOf v Is DBNull Then v = Nothing
-        If Not Object.Equals(p.GetValue(b.Control, Nothing), v) Then p.SetValue(b.Control, v, Nothing)
+        If Object.Equals(p.GetValue(b.Control, Nothing), v) Then Continue For
+        Dim ctlPrima As Control = NTSBinding.ctlMostrato
+        Dim modo As DataSourceUpdateMode = b.DataSourceUpdateMode
+        NTSBinding.ctlMostrato = b.Control
+        b.DataSourceUpdateMode = DataSourceUpdateMode.Never
+        Try
+          p.SetValue(b.Control, v, Nothing)
+        Finally
+          b.DataSourceUpdateMode = modo
+          NTSBinding.ctlMostrato = ctlPrima
+        End Try
       Next
     End Sub
 
@@ -222,7 +232,12 @@ Namespace SytaVan
         If b IsNot Nothing AndAlso b.NTSDbField.Contains(".") Then
           Dim strCol As String = b.NTSDbField.Substring(b.NTSDbField.IndexOf("."c) + 1)
           CType(b, Control).DataBindings.Clear()
-          lstBinding.Add(CType(b, Control).DataBindings.Add(b.NTSProprietaBinding, dc, strCol, True, DataSourceUpdateMode.OnPropertyChanged, ""))
+          ' The binding shows the value as it is added: nothing is written back meanwhile.
+          NTSBinding.ctlMostrato = CType(b, Control)
+          Dim bnd As Binding = CType(b, Control).DataBindings.Add(b.NTSProprietaBinding, dc, strCol, True, DataSourceUpdateMode.Never, "")
+          NTSBinding.ctlMostrato = Nothing
+          bnd.DataSourceUpdateMode = DataSourceUpdateMode.OnPropertyChanged
+          lstBinding.Add(bnd)
         End If
         AggiungiBinding(dc, c)
       Next

@@ -29,9 +29,9 @@ Public Class MessaggiTests
   Public Sub Rispondi_AlMittenteConROggettoECitazione()
     For Each bIsBis As Boolean In {False, True}
       Dim oMenu As CLE__MENU = Ambiente.NuovoMenu(bIsBis)
-      Dim lId As Integer = Memorizza("cliente@esterno.example", "Preventivo " & bIsBis, "<html><body>Testo originale</body></html>", "N", " ", "T:io@prova.example")
+      Dim lId As Integer = Memorizza("cliente@esterno.example", "Preventivo " & bIsBis, "<html><body>Testo originale</body></html>", "N", If(bIsBis, " ", "Acquisti <acquisti@esterno.example>"), "T:io@prova.example")
       Dim ctl As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=Rispondi", "dPar1=" & lId)
-      Assert.Equal("cliente@esterno.example;", ctl.edA.Text)
+      Assert.Equal(If(bIsBis, "cliente@esterno.example;", "acquisti@esterno.example; "), ctl.edA.Text)
       Assert.Equal("R: Preventivo " & bIsBis, ctl.edEm_oggetto.Text)
       Assert.Contains("Testo originale", Testo(ctl))
       Dim strMail As String = Invia(ctl, "R: Preventivo " & bIsBis)
@@ -43,8 +43,9 @@ Public Class MessaggiTests
 
   <Fact>
   Public Sub RispTutti_AltriDestinatariSenzaDoppiNeMittente()
+    Dim oMenu As CLE__MENU = Ambiente.NuovoMenu()
     Dim lId As Integer = Memorizza("cliente@esterno.example", "Riunione", "Ci vediamo", "N", " ", "T:io@prova.example", "T:altro@esterno.example", "T:Altro@esterno.example", "C:terzo@esterno.example", "C:io@prova.example")
-    Dim ctl As NTSXXWMAI = Ambiente.Apri(Ambiente.NuovoMenu(), "strParam=RispTutti", "dPar1=" & lId, "strPar2=io@prova.example")
+    Dim ctl As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=RispTutti", "dPar1=" & lId, "strPar2=io@prova.example")
     Assert.Equal("cliente@esterno.example; altro@esterno.example; ", ctl.edA.Text)
     Assert.Equal("terzo@esterno.example; ", ctl.edCc.Text)
     Assert.Equal("R: Riunione", ctl.edEm_oggetto.Text)
@@ -76,27 +77,28 @@ Public Class MessaggiTests
   Public Sub CaricaEmail_BozzaConPerContoDi()
     For Each bIsBis As Boolean In {False, True}
       Dim oMenu As CLE__MENU = Ambiente.NuovoMenu(bIsBis)
-      Dim lId As Integer = Memorizza("info@prova.example", "Bozza listino", "<html><body>Nuovo listino</body></html>", "S", "vendite@prova.example", "T:anna@cliente.example", "D:lucia@prova.example")
+      Dim lId As Integer = Memorizza("info@prova.example", "Bozza listino", "<html><body>Nuovo listino</body></html>", "S", "io@prova.example", "T:anna@cliente.example", "D:lucia@prova.example")
       Ambiente.Esegui("INSERT INTO emailall (ema_id, ema_riga, codditt, ema_nomf, ema_file) VALUES (@p0, 1, 'PROVA', 'listino.txt', @p1)", lId, Text.Encoding.UTF8.GetBytes("prezzi"))
       Dim ctl As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=CaricaEmail", "dPar1=" & lId)
       Assert.Equal("Bozza listino", ctl.edEm_oggetto.Text)
       Assert.Equal("anna@cliente.example;", ctl.edA.Text)
       Assert.Equal("lucia@prova.example;", ctl.edCcn.Text)
-      Assert.Equal("vendite@prova.example", CLN__STD.NTSCStr(ctl.cbEm_mitt.SelectedValue))
+      Assert.Equal("io@prova.example", CLN__STD.NTSCStr(ctl.cbEm_mitt.SelectedValue))
       Assert.Equal("info@prova.example", CLN__STD.NTSCStr(ctl.cbEm_indrisp.SelectedValue))
       Assert.Contains("Nuovo listino", Testo(ctl))
       Assert.Equal(1, ctl.arAllegati.Count)
       Dim strMail As String = Invia(ctl, "Bozza listino")
       Assert.Contains("From: info@prova.example", strMail)
       Assert.Contains("prezzi", strMail)
-      Assert.True(Ambiente.AttendiChe(Function() Ambiente.Leggi("SELECT 1 FROM emails WHERE em_id = @p0 AND em_bozza = 'N' AND em_mitt = 'info@prova.example' AND em_indrisp = 'vendite@prova.example'", lId).Rows.Count = 1))
+      Assert.True(Ambiente.AttendiChe(Function() Ambiente.Leggi("SELECT 1 FROM emails WHERE em_id = @p0 AND em_bozza = 'N' AND em_mitt = 'info@prova.example' AND em_indrisp = 'io@prova.example'", lId).Rows.Count = 1))
     Next
   End Sub
 
   <Fact>
   Public Sub SpedisciEmail_InviaIlMessaggioDopoCinqueSecondi()
+    Dim oMenu As CLE__MENU = Ambiente.NuovoMenu()
     Dim lId As Integer = Memorizza("io@prova.example", "Invio differito", "<html><body>Promemoria</body></html>", "S", " ", "T:alfa@cliente.example")
-    Dim ctl As NTSXXWMAI = Ambiente.Apri(Ambiente.NuovoMenu(), "strParam=SpedisciEmail", "dPar1=" & lId)
+    Dim ctl As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=SpedisciEmail", "dPar1=" & lId)
     Ambiente.Attendi(3000)
     Assert.False(Ambiente.Posta.Any(Function(m) m.Contains("Invio differito")))
     Assert.True(Ambiente.AttendiChe(Function() Ambiente.Posta.Any(Function(m) m.Contains("Invio differito") AndAlso m.Contains("Promemoria"))), String.Join("|", CLE__APP.Messaggi))
