@@ -4,7 +4,7 @@ Imports SytaVan.BEXXWMAI
 ''' send, sending and its failure, and the entity's rules these rest on.</summary>
 Public Class MessaggiTests
 
-  ''' <summary>Stores a message as received from outside, with its recipients ("T:a", "C:b") and returns its id.</summary>
+  ''' <summary>Stores a message (a draft with strBozza "S") with its recipients ("T:a", "C:b") and returns its id.</summary>
   Private Shared Function Memorizza(ByVal strMitt As String, ByVal strOggetto As String, ByVal strTesto As String, ByVal strBozza As String, ByVal strIndrisp As String, ByVal ParamArray strDes() As String) As Integer
     Dim lId As Integer = CInt(Ambiente.Leggi("INSERT INTO emails (codditt, em_utente, em_mitt, em_indrisp, em_oggetto, em_bozza, em_data, em_testomsg, em_idmsgest, em_idmsgserver) " &
       "VALUES ('PROVA', 'admin', @p0, @p1, @p2, @p3, now(), @p4, '<orig@esterno.example>', 'SRV9') RETURNING em_id", strMitt, strIndrisp, strOggetto, strBozza, strTesto).Rows(0)(0))
@@ -16,8 +16,9 @@ Public Class MessaggiTests
 
   ''' <summary>Sends and waits for the message with the subject at the SMTP server.</summary>
   Private Shared Function Invia(ByVal ctl As NTSXXWMAI, ByVal strOggetto As String) As String
+    Dim lPrima As Integer = Ambiente.Posta.Count(Function(m) m.Contains(strOggetto))
     ctl.tlbInvia.PerformClick()
-    Assert.True(Ambiente.AttendiChe(Function() Ambiente.Posta.Any(Function(m) m.Contains(strOggetto))), String.Join("|", CLE__APP.Messaggi))
+    Assert.True(Ambiente.AttendiChe(Function() Ambiente.Posta.Count(Function(m) m.Contains(strOggetto)) > lPrima), String.Join("|", CLE__APP.Messaggi))
     Return Ambiente.Posta.Last(Function(m) m.Contains(strOggetto))
   End Function
 
@@ -29,6 +30,7 @@ Public Class MessaggiTests
   Public Sub Rispondi_AlMittenteConROggettoECitazione()
     For Each bIsBis As Boolean In {False, True}
       Dim oMenu As CLE__MENU = Ambiente.NuovoMenu(bIsBis)
+      ' To is the reply-to (em_indrisp) where the original has one, else its sender.
       Dim lId As Integer = Memorizza("cliente@esterno.example", "Preventivo " & bIsBis, "<html><body>Testo originale</body></html>", "N", If(bIsBis, " ", "Acquisti <acquisti@esterno.example>"), "T:io@prova.example")
       Dim ctl As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=Rispondi", "dPar1=" & lId)
       Assert.Equal(If(bIsBis, "cliente@esterno.example;", "acquisti@esterno.example; "), ctl.edA.Text)
@@ -98,10 +100,11 @@ Public Class MessaggiTests
   Public Sub SpedisciEmail_InviaIlMessaggioDopoCinqueSecondi()
     Dim oMenu As CLE__MENU = Ambiente.NuovoMenu()
     Dim lId As Integer = Memorizza("io@prova.example", "Invio differito", "<html><body>Promemoria</body></html>", "S", " ", "T:alfa@cliente.example")
+    Dim lPrima As Integer = Ambiente.Posta.Count(Function(m) m.Contains("Invio differito"))
     Dim ctl As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=SpedisciEmail", "dPar1=" & lId)
     Ambiente.Attendi(3000)
-    Assert.False(Ambiente.Posta.Any(Function(m) m.Contains("Invio differito")))
-    Assert.True(Ambiente.AttendiChe(Function() Ambiente.Posta.Any(Function(m) m.Contains("Invio differito") AndAlso m.Contains("Promemoria"))), String.Join("|", CLE__APP.Messaggi))
+    Assert.Equal(lPrima, Ambiente.Posta.Count(Function(m) m.Contains("Invio differito")))
+    Assert.True(Ambiente.AttendiChe(Function() Ambiente.Posta.Count(Function(m) m.Contains("Invio differito") AndAlso m.Contains("Promemoria")) > lPrima), String.Join("|", CLE__APP.Messaggi))
     Assert.True(Ambiente.AttendiChe(Function() Ambiente.Leggi("SELECT 1 FROM emails WHERE em_id = @p0 AND em_bozza = 'N'", lId).Rows.Count = 1))
   End Sub
 
@@ -147,6 +150,10 @@ Public Class MessaggiTests
       Dim strFile As String = Path.Combine(Path.GetTempPath(), "nota-" & Guid.NewGuid.ToString("N") & ".txt")
       File.WriteAllText(strFile, "nota interna")
       NTSOpenFileDialog.RispostaTest = Function() New String() {strFile}
+      If bIsBis Then Ambiente.SulProssimoDialogo(Of FRM__ALLE)(Sub(f)
+                                                                 f.tlbNuovo.PerformClick()
+                                                                 f.Close()
+                                                               End Sub)
       ctl.cmdAllegati.PerformClick()
       NTSOpenFileDialog.RispostaTest = Nothing
       ctl.edEm_oggetto.Text = "Da finire"
