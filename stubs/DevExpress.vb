@@ -485,6 +485,18 @@ Namespace Global.DevExpress.XtraBars
       End Set
     End Property
 
+    ''' <summary>The host's image file of the item: loaded where there is one.</summary>
+    Private strGlyphPath As String = ""
+    Public Property GlyphPath As String
+      Get
+        Return strGlyphPath
+      End Get
+      Set(ByVal value As String)
+        strGlyphPath = value
+        If value <> "" AndAlso IO.File.Exists(value) Then Glyph = Image.FromFile(value)
+      End Set
+    End Property
+
     ''' <summary>What a click on the item does: raises ItemClick.</summary>
     Public Overridable Sub PerformClick()
       If bEnabled Then RaiseEvent ItemClick(Me, New ItemClickEventArgs(Me))

@@ -276,54 +276,17 @@ Namespace SytaVan
     End Sub
   End Class
 
-  ''' <summary>Loads the glyph from the file named, where there is one.</summary>
-  Public Module NTSGlyph
-    Public Sub CaricaGlyph(ByVal it As BarItem, ByVal strPath As String)
-      If strPath <> "" AndAlso File.Exists(strPath) Then it.Glyph = Image.FromFile(strPath)
-    End Sub
-  End Module
-
   Public Class NTSBarButtonItem
     Inherits BarButtonItem
-    Private strGlyphPath As String = ""
-    Public Property GlyphPath As String
-      Get
-        Return strGlyphPath
-      End Get
-      Set(ByVal value As String)
-        strGlyphPath = value
-        CaricaGlyph(Me, value)
-      End Set
-    End Property
   End Class
 
   Public Class NTSBarSubItem
     Inherits BarSubItem
-    Private strGlyphPath As String = ""
-    Public Property GlyphPath As String
-      Get
-        Return strGlyphPath
-      End Get
-      Set(ByVal value As String)
-        strGlyphPath = value
-        CaricaGlyph(Me, value)
-      End Set
-    End Property
   End Class
 
   Public Class NTSBarMenuItem
     Inherits BarCheckItem
     Public Property NTSIsCheckBox As Boolean
-    Private strGlyphPath As String = ""
-    Public Property GlyphPath As String
-      Get
-        Return strGlyphPath
-      End Get
-      Set(ByVal value As String)
-        strGlyphPath = value
-        CaricaGlyph(Me, value)
-      End Set
-    End Property
   End Class
 
   ''' <summary>A context menu that shows the links of its sub item.</summary>
