@@ -2,9 +2,10 @@ Imports SytaVan.CLN__STD
 
 ''' <summary>
 ''' Base of the composer's lookups FRMXXSEOF (offers), FRMXXSEDO (orders) and FRMXXSESC (due
-''' dates): a read-only list of the company's rows that fills the window, with Conferma and Annulla
-''' on the right. Conferma, or a double click, hands the chosen row back through params
-''' (Restituisci) with bPar1 = True; Annulla, or closing the window, leaves bPar1 False.
+''' dates), and of the reference picker FRMXXCOC1: a read-only list of the company's rows that fills
+''' the window, with Conferma and Annulla on the right. Conferma, or a double click, hands the chosen
+''' row back through params (Restituisci) with bPar1 = True; Annulla, or closing the window, leaves
+''' bPar1 False.
 ''' </summary>
 Public MustInherit Class FRMXXSELI
     Inherits FRM__CHIL
@@ -54,22 +55,8 @@ Public MustInherit Class FRMXXSELI
         Me.pnRight.Name = "pnRight"
         Me.pnRight.Size = New System.Drawing.Size(88, 319)
         Me.pnRight.TabIndex = 1
-        '
-        'cmdConferma
-        '
-        Me.cmdConferma.Location = New System.Drawing.Point(7, 12)
-        Me.cmdConferma.Name = "cmdConferma"
-        Me.cmdConferma.Size = New System.Drawing.Size(75, 26)
-        Me.cmdConferma.TabIndex = 0
-        Me.cmdConferma.Text = "Conferma"
-        '
-        'cmdAnnulla
-        '
-        Me.cmdAnnulla.Location = New System.Drawing.Point(7, 41)
-        Me.cmdAnnulla.Name = "cmdAnnulla"
-        Me.cmdAnnulla.Size = New System.Drawing.Size(75, 26)
-        Me.cmdAnnulla.TabIndex = 1
-        Me.cmdAnnulla.Text = "Annulla"
+        Pulsante(Me.cmdConferma, "cmdConferma", "Conferma", 0)
+        Pulsante(Me.cmdAnnulla, "cmdAnnulla", "Annulla", 1)
         '
         'Form
         '
@@ -82,6 +69,15 @@ Public MustInherit Class FRMXXSELI
         Me.Text = strTitolo
         Me.pnRight.ResumeLayout(False)
         Me.ResumeLayout(False)
+    End Sub
+
+    ''' <summary>A button of the right panel on row lRiga, counted from 0 at the top.</summary>
+    Protected Sub Pulsante(ByVal cmd As NTSButton, ByVal strNome As String, ByVal strTesto As String, ByVal lRiga As Integer)
+        cmd.Location = New System.Drawing.Point(7, 12 + 29 * lRiga)
+        cmd.Name = strNome
+        cmd.Size = New System.Drawing.Size(75, 26)
+        cmd.TabIndex = lRiga
+        cmd.Text = strTesto
     End Sub
 #End Region
 
@@ -104,6 +100,12 @@ Public MustInherit Class FRMXXSELI
 
     ''' <summary>Puts the chosen row's key into oPar.</summary>
     Protected MustOverride Sub Restituisci(ByVal dr As DataRow)
+
+    ''' <summary>Takes the chosen row on Conferma (by default Restituisci); False keeps the window open.</summary>
+    Protected Overridable Function Accetta(ByVal dr As DataRow) As Boolean
+        Restituisci(dr)
+        Return True
+    End Function
 #End Region
 
     Public Function Init(ByRef Menu As CLE__MENU, Optional ByRef Param As CLE__CLDP = Nothing, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
@@ -190,7 +192,7 @@ Public MustInherit Class FRMXXSELI
                 oApp.MsgBoxErr(TestoNessunaRiga())
                 Exit Sub
             End If
-            Restituisci(dr)
+            If Not Accetta(dr) Then Exit Sub
             oPar.bPar1 = True
             Me.Close()
         Catch ex As Exception
