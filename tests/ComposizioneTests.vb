@@ -20,17 +20,19 @@ Public Class ComposizioneTests
     ctl.cmdAllegati.PerformClick()
     NTSOpenFileDialog.RispostaTest = Nothing
     ctl.edEm_oggetto.Text = "Offerta"
-    ctl.ceEditor.wbEmail.Document.Body.InnerHtml = "Buongiorno" & ctl.ceEditor.wbEmail.Document.Body.InnerHtml
+    ctl.ceEditor.wbEmail.Document.Body.InnerHtml = "Buon<i>giorno</i>" & ctl.ceEditor.wbEmail.Document.Body.InnerHtml
     Dim lPrima As Integer = Ambiente.Posta.Length
     ctl.tlbInvia.PerformClick()
     Assert.True(Ambiente.AttendiChe(Function() Ambiente.Posta.Length > lPrima), String.Join("|", CLE__APP.Messaggi))
     Dim strMail As String = Ambiente.Posta.Last(Function(m) m.Contains("Offerta"))
     Assert.Contains("anna@cliente.example", strMail)
     Assert.Contains("paolo@lead.example", strMail)
-    Assert.Contains("Buongiorno", strMail)
+    Assert.Contains("Buon<i>giorno</i>", strMail)
     Assert.Contains(Path.GetFileName(strFile), strMail)
-    Dim dt As DataTable = Ambiente.Leggi("SELECT em_id FROM emails WHERE em_oggetto = 'Offerta' AND em_bozza <> 'S'")
+    Dim dt As DataTable = Ambiente.Leggi("SELECT em_id, em_testomsg, em_testotxt FROM emails WHERE em_oggetto = 'Offerta' AND em_bozza <> 'S'")
     Assert.Equal(1, dt.Rows.Count)
+    Assert.Contains("Buon<i>giorno</i>", CStr(dt.Rows(0)(1)))
+    Assert.StartsWith("Buongiorno", CStr(dt.Rows(0)(2)))
     Assert.Equal(2L, Ambiente.Leggi("SELECT count(*) FROM emaildes WHERE emd_id = @p0 AND emd_tipodes IN ('T','C')", dt.Rows(0)(0)).Rows(0)(0))
     Assert.Equal(1L, Ambiente.Leggi("SELECT count(*) FROM emailall WHERE ema_id = @p0", dt.Rows(0)(0)).Rows(0)(0))
   End Sub

@@ -42,17 +42,6 @@ Public Class EditorTests
     Assert.DoesNotContain("Mario Rossi", Corpo(ctl))
   End Sub
 
-  <Fact>
-  Public Sub TestoScritto_EQuelloCheSiSalva()
-    Dim ctl As NTSXXWMAI = Ambiente.Apri(Ambiente.NuovoMenu(), "strPar3=a@x.example")
-    ctl.edEm_oggetto.Text = "Bozza"
-    ctl.ceEditor.wbEmail.Document.Body.InnerHtml = "Riga <i>uno</i>" & Corpo(ctl)
-    ctl.tlbSalva.PerformClick()
-    Dim dr As DataRow = Ambiente.Leggi("SELECT em_testomsg, em_testotxt FROM emails WHERE em_oggetto = 'Bozza'").Rows(0)
-    Assert.Contains("Riga <i>uno</i>", CStr(dr(0)))
-    Assert.StartsWith("Riga uno", CStr(dr(1)))
-  End Sub
-
   Private Shared Function Preparato(ByVal strHtml As String, ByVal strTesto As String) As CLE__CLDP
     Dim dt As New DataTable
     For Each c As String In New String() {"codditt", "em_tipork", "em_numcontr", "em_anno", "em_serie", "em_numord", "em_vers", "em_numrata", "em_codchia", "em_codoppo", "em_codcrac", "em_oggetto", "em_richric", "a", "cc", "html", "testo", "allegati"}
