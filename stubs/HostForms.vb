@@ -133,12 +133,18 @@ Namespace SytaVan
       CLE__APP.Mostra(strTitolo & vbCrLf & strTesto, MsgBoxStyle.Critical)
     End Sub
 
-    ''' <summary>Validates the control that has the focus, so its value reaches the data.</summary>
-    Public Sub ValidaLastControl()
+    ''' <summary>The innermost control that has the focus.</summary>
+    Private Function ControlloAttivo() As Control
       Dim c As Control = ActiveControl
       While TypeOf c Is ContainerControl AndAlso CType(c, ContainerControl).ActiveControl IsNot Nothing
         c = CType(c, ContainerControl).ActiveControl
       End While
+      Return c
+    End Function
+
+    ''' <summary>Validates the control that has the focus, so its value reaches the data.</summary>
+    Public Sub ValidaLastControl()
+      Dim c As Control = ControlloAttivo()
       If c Is Nothing Then Return
       For Each b As Binding In c.DataBindings
         b.WriteValue()
@@ -166,10 +172,7 @@ Namespace SytaVan
 
     ''' <summary>Opens the zoom of the focused field where it has one, and puts the chosen code in it.</summary>
     Public Sub NTSCallStandardZoom()
-      Dim c As Control = ActiveControl
-      While TypeOf c Is ContainerControl AndAlso CType(c, ContainerControl).ActiveControl IsNot Nothing
-        c = CType(c, ContainerControl).ActiveControl
-      End While
+      Dim c As Control = ControlloAttivo()
       Dim ed As NTSTextBoxBase = TryCast(c, NTSTextBoxBase)
       If ed Is Nothing OrElse ed.strTabella = "" OrElse ed.oMenu Is Nothing Then Return
       NTSZOOM.oMenu = ed.oMenu
