@@ -507,6 +507,8 @@ Namespace BEXXWMAI
           dsShared.Tables("EMAILDES").Rows.Remove(dr)
           bTrovato = True
         Next
+        ' The form re-enables the company choice once no reference is left.
+        If bTrovato Then ThrowRemoteEvent(New NTSEventArgs("CHECKCAMBIODITTA", ""))
         Return bTrovato
       Catch ex As Exception
         GestErrore(ex)

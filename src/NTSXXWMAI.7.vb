@@ -289,7 +289,7 @@ Partial Public Class NTSXXWMAI
             frmSedi.Init(oMenu, Nothing, strDitta, Nothing)
             frmSedi.InitEntity(oCleWmai)
             frmSedi.strDittaInUso = oCleWmai.strDittaCorrente
-            ' "A" selects the To list; cmdCc uses "C" and cmdCcn uses "N".
+            ' "A" selects the To list; cmdCc uses "Cc" and cmdCcn uses "Ccn".
             frmSedi.strTipo = "A" ' Indirizzo Email
             frmSedi.ShowDialog()
             If frmSedi.bOk Then
@@ -316,7 +316,7 @@ Partial Public Class NTSXXWMAI
             frmSedi.Init(oMenu, Nothing, strDitta, Nothing)
             frmSedi.InitEntity(oCleWmai)
             frmSedi.strDittaInUso = oCleWmai.strDittaCorrente
-            frmSedi.strTipo = "C" ' Indirizzo Email
+            frmSedi.strTipo = "Cc" ' Indirizzo Email
             frmSedi.ShowDialog()
             If frmSedi.bOk Then
                 If edCc.Text.Length <> 0 Then
@@ -340,7 +340,7 @@ Partial Public Class NTSXXWMAI
             frmSedi.Init(oMenu, Nothing, strDitta, Nothing)
             frmSedi.InitEntity(oCleWmai)
             frmSedi.strDittaInUso = oCleWmai.strDittaCorrente
-            frmSedi.strTipo = "N" ' Indirizzo Email
+            frmSedi.strTipo = "Ccn" ' Indirizzo Email
             frmSedi.ShowDialog()
             If frmSedi.bOk Then
                 If edCcn.Text.Trim.Length <> 0 Then

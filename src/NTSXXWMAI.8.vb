@@ -387,7 +387,7 @@ Partial Public Class NTSXXWMAI
             If Not CLN__STD.IsBis() Then
                 Try
                     strFileName = strFileAlle
-                    Dim ico As System.Drawing.Icon = System.Drawing.Icon.FromHandle(ExtractAssociatedIcon(Handle, strFileName, 0))
+                    Dim ico As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strFileName)
                     pcbAllegati.Image = ico.ToBitmap
                     pcbAllegati.Size = New System.Drawing.Size(20, 20)
                 Catch ex As Exception

@@ -26,14 +26,6 @@ Partial Public Class NTSXXWMAI
   Public lLead As Integer
   Public dttProposto As DataTable
 
-  ''' <summary>
-  ''' Win32 shell32 call. Auto lets the runtime pick the ANSI or Unicode entry point and marshal
-  ''' lpIconPath to match. The returned IntPtr is an icon handle that the caller owns and must free
-  ''' with DestroyIcon. IntPtr.Zero means no icon could be extracted. lpiIcon is passed ByRef
-  ''' because the function can write an icon index back into it.
-  ''' </summary>
-  Public Declare Auto Function ExtractAssociatedIcon Lib "shell32" (ByVal hInst As IntPtr, ByVal lpIconPath As String, ByRef lpiIcon As Integer) As IntPtr
-
     'UserControl esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)

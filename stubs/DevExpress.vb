@@ -273,6 +273,11 @@ Namespace Global.DevExpress.XtraEditors
   Public Class ListBoxControl
     Inherits ListBox
     Implements ISupportInitialize
+    ''' <summary>Rows at the ItemHeight that is set, in a thin border, the height not cut to whole rows.</summary>
+    Public Sub New()
+      IntegralHeight = False
+      BorderStyle = BorderStyle.FixedSingle
+    End Sub
     Public Sub BeginInit() Implements ISupportInitialize.BeginInit
     End Sub
     Public Sub EndInit() Implements ISupportInitialize.EndInit

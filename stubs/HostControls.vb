@@ -242,6 +242,12 @@ Namespace SytaVan
     Inherits ListBoxControl
     Public Property NTSDbField As String = ""
     Public Property ShowToolTips As Boolean
+    ''' <summary>Focused also once the list is its container's active control, as the host's list reports it.</summary>
+    Public Overrides ReadOnly Property Focused As Boolean
+      Get
+        Return MyBase.Focused OrElse (Parent IsNot Nothing AndAlso Parent.GetContainerControl().ActiveControl Is Me)
+      End Get
+    End Property
     Public Shadows ReadOnly Property SelectedValue As Object
       Get
         If DataSource Is Nothing Then Return SelectedItem

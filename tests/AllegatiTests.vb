@@ -22,7 +22,7 @@ Public Class AllegatiTests
     NTSOpenFileDialog.RispostaTest = Nothing
     Dim c As Control.ControlCollection = ctl.pnAllegati.Controls
     Assert.Equal(6, c.Count)
-    Assert.IsType(Of NTSPictureBox)(c(0))
+    Assert.NotNull(CType(c(0), NTSPictureBox).Image)
     Assert.Equal(New String() {"offerta.pdf (3 KB)", strLungo & " (0 KB)", "listino.txt (2 KB)"}, {c(1).Text, c(3).Text, c(5).Text})
     Assert.True(c(4).Top > c(2).Top AndAlso c(4).Left = 0 AndAlso c(2).Left > 0, "the third attachment wraps")
     Assert.Equal(lAltezza + 23, ctl.pnAllegati.Height)

@@ -258,6 +258,18 @@ Public Class CollegamentiTests
     Assert.Equal("Alfa Srl", ctl.lbCollega.Text)
     Assert.Equal(1001, CInt(ctl.dsWmai.Tables("EMAILDES").Select("emd_tipodes = 'B'").Single()("emd_contodest")))
     Assert.False(ctl.cbCodditt.Enabled)
+    Dim bAbilitata As Boolean = False
+    Ambiente.SulProssimoDialogo(Of FRM__ALLE)(Sub(f)
+                                                f.grvAlle.FocusedRowHandle = 0
+                                                f.tlbCancella.PerformClick()
+                                                ' The open dialog disables the composer's form: its own state is read.
+                                                ctl.FindForm().Enabled = True
+                                                bAbilitata = ctl.cbCodditt.Enabled
+                                                ctl.FindForm().Enabled = False
+                                                f.tlbEsci.PerformClick()
+                                              End Sub)
+    ctl.cmdRiferimenti.PerformClick()
+    Assert.True(bAbilitata)
   End Sub
 
 End Class

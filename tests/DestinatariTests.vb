@@ -25,13 +25,16 @@ Public Class DestinatariTests
     Assert.Equal("", ctl.edA.Text)
     Assert.Empty(CLE__APP.Messaggi)
     Dim bOttimistico As Boolean = False
+    Dim strEtichetta As String = ""
     Ambiente.SulProssimoDialogo(Of FRMXXSEDE)(Sub(f)
                                                 bOttimistico = f.ckOttimistico.Checked
+                                                strEtichetta = f.lbAggiunti.Text
                                                 f.edAggiunti.Text = "z@z.example; "
                                                 f.cmdAnnulla.PerformClick()
                                               End Sub)
     ctl.cmdCc.PerformClick()
     Assert.True(bOttimistico)
+    Assert.Equal("Cc:", strEtichetta)
     Assert.Equal("x@y.example; lucia@prova.example; mario@prova.example; paolo@lead.example; ", ctl.edCc.Text)
   End Sub
 
@@ -136,6 +139,8 @@ Public Class DestinatariTests
     Scrivi(ctl.edCcn, "x@y.example; alf")
     ctl.edCcn_KeyUp(ctl.edCcn, New KeyEventArgs(Keys.F))
     Ambiente.Attendi(100)
+    ctl.lsbProposta.Focus()
+    Assert.True(ctl.lsbProposta.Visible)
     ctl.lsbProposta.SelectedIndex = 1
     ctl.lsbProposta_DoubleClick(ctl.lsbProposta, EventArgs.Empty)
     Assert.Equal("x@y.example; anna@cliente.example; ", ctl.edCcn.Text)
