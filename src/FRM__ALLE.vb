@@ -18,7 +18,6 @@ Public Class FRM__ALLE
 	''' list from oCleWmai on Load. Set it before the form loads.
 	''' </summary>
 	Public bAllegati As Boolean = True
-	Public strNomeFile As String = ""
 
 	Public Function Init(ByRef Menu As CLE__MENU, Optional ByRef Param As CLE__CLDP = Nothing, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
 		oMenu = Menu
@@ -145,6 +144,7 @@ Public Class FRM__ALLE
 		Dim strPath As String = ""
 		Dim astrSplit() As String = Nothing
 		Dim strFileName As String = ""
+		Dim strNomeFile As String = ""
 		Dim i As Integer = 0
 
 		Dim frmCleAlle As CLE__CLDP

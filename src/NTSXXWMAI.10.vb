@@ -171,7 +171,7 @@ Partial Public Class NTSXXWMAI
 
                 '/// LO SPOSTAMENTO DEL CURSORE INDIETRO
             ElseIf e.KeyCode = Keys.Down Then
-                edA.SelectionStart -= 1
+                edA.SelectionStart = Math.Max(0, edA.SelectionStart - 1)
                 lsbProposta.Focus()
 
 
@@ -227,7 +227,7 @@ Partial Public Class NTSXXWMAI
 
                 '/// LO SPOSTAMENTO DEL CURSORE INDIETRO
             ElseIf e.KeyCode = Keys.Down Then
-                edCc.SelectionStart -= 1
+                edCc.SelectionStart = Math.Max(0, edCc.SelectionStart - 1)
                 lsbProposta.Focus()
 
 
@@ -275,7 +275,7 @@ Partial Public Class NTSXXWMAI
 
                 '/// LO SPOSTAMENTO DEL CURSORE INDIETRO
             ElseIf e.KeyCode = Keys.Down Then
-                edCcn.SelectionStart -= 1
+                edCcn.SelectionStart = Math.Max(0, edCcn.SelectionStart - 1)
                 lsbProposta.Focus()
 
 

@@ -114,8 +114,6 @@ Partial Public Class NTSXXWMAI
 	Public Overridable Sub Chiudi()
 	Try
 		
-		oParent.Top += 10000
-		
 		' Activities are updated after sending, except when they were already generated before
 		' sending and em_useimap is not "N".
 		If Not (oCleWmai.bGeneraAttivitPreInvioEmail AndAlso NTSCStr(oCleWmai.dttDati.Rows(0)("em_useimap"))<> "N") Then Call AggiornaAttivit()
@@ -123,6 +121,8 @@ Partial Public Class NTSXXWMAI
 		
 		If tlbEsci.Visible = True Then
 			
+			' Riattiva brings the window back itself, so only this branch moves it here.
+			oParent.Top += 10000
 			' Cleared before closing so the draft prompt in tlbSalva_ItemClick, which requires
 			' bSalva, is not offered for a message already sent.
 			bSalva = False

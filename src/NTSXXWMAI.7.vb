@@ -65,7 +65,7 @@ Partial Public Class NTSXXWMAI
     End Function
     Overridable Function ProponiAttivit(ByVal lLead As Integer, ByVal bGenera As Boolean) As Boolean
         Try
-            Call ProponiAttivit(lLead, bGenera, 0)
+            Return ProponiAttivit(lLead, bGenera, 0)
         Catch ex As Exception
             GestError(ex, Me)
         End Try
@@ -362,7 +362,9 @@ Partial Public Class NTSXXWMAI
             ' drawing.
             If e.Item.ToString.Substring(0, 1) <> "-" Then Exit Sub
             e.Appearance.DrawBackground(e.Cache, e.Bounds)
-            e.Graphics.DrawString(e.Item.ToString, New Font("Tahoma", 8.25F, FontStyle.Bold), Brushes.Black, e.Bounds)
+            Using fntGrassetto As New Font("Tahoma", 8.25F, FontStyle.Bold)
+                e.Graphics.DrawString(e.Item.ToString, fntGrassetto, Brushes.Black, e.Bounds)
+            End Using
             e.Handled = True
         Catch ex As Exception
             Dim strMsgErr As String = GestError(ex, Me)

@@ -389,6 +389,7 @@ Partial Public Class NTSXXWMAI
                     strFileName = strFileAlle
                     Dim ico As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strFileName)
                     pcbAllegati.Image = ico.ToBitmap
+                    ico.Dispose()
                     pcbAllegati.Size = New System.Drawing.Size(20, 20)
                 Catch ex As Exception
                     ' If icon extraction fails, the box still gets the 20x20 size, so the row

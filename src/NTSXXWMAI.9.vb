@@ -97,7 +97,7 @@ Partial Public Class NTSXXWMAI
                     ' Count - 2 is the icon added just before this label, so it moves to the start
                     ' of the new row with it.
                     Me.pnAllegati.Controls(Me.pnAllegati.Controls.Count - 2).Left = 0
-                    Me.pnAllegati.Controls(Me.pnAllegati.Controls.Count - 2).Top += lAltAll
+                    Me.pnAllegati.Controls(Me.pnAllegati.Controls.Count - 2).Top = lAltAll
                     ' This is called once per added row, with the same 23-pixel step the panel
                     ' grew by.
                     SpostaControlli(pnAllegati.Top + 3, lAltezza)

@@ -33,6 +33,10 @@ Public Class AllegatiTests
     Assert.Equal(4, c.Count)
     Assert.Equal(New String() {astrFile(0), astrFile(2)}, ctl.arAllegati.Cast(Of String).ToArray)
     Assert.Empty(CLE__APP.Messaggi)
+    ' An attached mail that wraps to a third row: its icon moves with its label.
+    Ambiente.Esegui("INSERT INTO emails (codditt, em_oggetto, em_idmsgserver) VALUES ('PROVA', @p0, '_rfc822_0_1')", strLungo & strLungo)
+    ctl.AggiungiEmailAllegata(1)
+    Assert.Equal(c(c.Count - 1).Top - 4, c(c.Count - 2).Top)
   End Sub
 
   ''' <summary>IsBis: the attachments go through FRM__ALLE, which adds, opens, deletes and keeps the list on exit.</summary>

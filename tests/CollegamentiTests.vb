@@ -158,6 +158,8 @@ Public Class CollegamentiTests
     Invia(oMenu, Ambiente.Apri(oMenu, "strPar3=beta@lead.example;l8@x.example;l9@x.example;l10@x.example"), "Nessuna", 6)
     Ambiente.Attendi(1000)
     Assert.Equal(6, Richieste(oMenu, "FRMCRCRAC").Length)
+    Assert.True(Ambiente.Apri(oMenu, "strPar3=beta@lead.example").ProponiAttivit(2, False))
+    Assert.Equal(7, Richieste(oMenu, "FRMCRCRAC").Length)
   End Sub
 
   <Fact>

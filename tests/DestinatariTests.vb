@@ -36,6 +36,13 @@ Public Class DestinatariTests
     Assert.True(bOttimistico)
     Assert.Equal("Cc:", strEtichetta)
     Assert.Equal("x@y.example; lucia@prova.example; mario@prova.example; paolo@lead.example; ", ctl.edCc.Text)
+    ctl.edCcn.Text = "x@y.example; "
+    Ambiente.SulProssimoDialogo(Of FRMXXSEDE)(Sub(f)
+                                                f.edAggiunti.Text = "z@z.example; "
+                                                f.cmdConferma.PerformClick()
+                                              End Sub)
+    ctl.cmdCcn.PerformClick()
+    Assert.Equal("x@y.example; z@z.example; ", ctl.edCcn.Text)
   End Sub
 
   ''' <summary>Name and surname from their start (anywhere when "Ottimistico"), code and role exactly.</summary>

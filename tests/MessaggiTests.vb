@@ -129,7 +129,7 @@ Public Class MessaggiTests
   End Sub
 
   <Fact>
-  Public Sub Invia_ServerAssente_MostraErroreERiattiva()
+  Public Sub Invia_ServerAssenteOEsciNascosto_Riattiva()
     For Each bIsBis As Boolean In {False, True}
       Dim oMenu As CLE__MENU = Ambiente.NuovoMenu(bIsBis)
       Ambiente.Esegui("UPDATE emailda SET eda_porta = 1")
@@ -140,6 +140,13 @@ Public Class MessaggiTests
       Assert.True(Ambiente.AttendiChe(Function() ctl.pnTutto.Enabled AndAlso ctl.FindForm.Visible AndAlso Not ctl.pnInvio.Visible))
       Assert.Equal(0, Ambiente.Leggi("SELECT 1 FROM emails").Rows.Count)
     Next
+    ' Sent with the exit button hidden: the composer stays open where it was.
+    Dim ctlResta As NTSXXWMAI = Ambiente.Apri(Ambiente.NuovoMenu(), "strPar3=alfa@cliente.example", "bPar2=False")
+    Dim lTop As Integer = ctlResta.FindForm.Top
+    ctlResta.edEm_oggetto.Text = "Resta"
+    ctlResta.tlbInvia.PerformClick()
+    Assert.True(Ambiente.AttendiChe(Function() Ambiente.Leggi("SELECT 1 FROM emails WHERE em_oggetto = 'Resta'").Rows.Count = 1 AndAlso ctlResta.pnTutto.Enabled))
+    Assert.Equal(lTop, ctlResta.FindForm.Top)
   End Sub
 
   <Fact>
