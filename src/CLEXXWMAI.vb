@@ -7,7 +7,7 @@ Namespace BEXXWMAI
   ''' <summary>
   ''' Entity of the e-mail composer: reads and writes the message (EMAILS, its recipients and
   ''' references EMAILDES, its attachments EMAILALL), the sender accounts and the address book, and
-  ''' sends the message (see CLEXXWMAI.2.vb for the text and the sending).
+  ''' sends the message (see CLEXXWMAI.Spedizione.vb for the text and the sending).
   ''' </summary>
   Partial Public Class CLEXXWMAI
     Inherits CLE__BASN

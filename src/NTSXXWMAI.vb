@@ -90,4 +90,7 @@ Partial Public Class NTSXXWMAI
     Public WithEvents lbXx_codoppo As SytaVan.NTSLabel
     Public WithEvents edEm_codoppo As SytaVan.NTSTextBoxNum
     Public WithEvents lbOppo As SytaVan.NTSLabel
+    Public WithEvents cbCodditt As SytaVan.NTSComboBox
+    Public WithEvents lbDitta As SytaVan.NTSLabel
+    Public WithEvents tlbInvia As SytaVan.NTSBarButtonItem
 End Class
