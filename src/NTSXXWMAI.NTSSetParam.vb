@@ -5,7 +5,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Data
 Imports System.Drawing
-Imports microsoft.mshtml
+Imports mshtml
 Imports Microsoft.VisualBasic
 Imports System.Windows.Forms
 Imports System.Drawing.Printing
