@@ -32,9 +32,9 @@ Partial Public Class NTSXXWMAI
                         ByRef Param As SytaVan.CLE__CLDP)
 
 
-        Dim dtPerson As New DataTable
-        Dim dtOffer As New DataTable
-        Dim dtMitt As New DataTable
+        Dim dttMitt As New DataTable
+        Dim dttPerContoDi As New DataTable
+        Dim dttMessaggio As New DataTable
         Dim strHtml As String = ""
 
         Try
@@ -143,7 +143,7 @@ Partial Public Class NTSXXWMAI
             End If
 
             'Carica tutte le combo
-            If Not CaricaCombo(dtPerson, dtOffer) Then
+            If Not CaricaCombo(dttMitt, dttPerContoDi) Then
                 Exit Sub
             End If
 
@@ -199,8 +199,8 @@ Partial Public Class NTSXXWMAI
                 Exit Sub
             End If
 
-            Dim strTemp1 As String = ""
-            Dim strTemp2 As String = ""
+            Dim strA As String = ""
+            Dim strCc As String = ""
 
             ' With no prepared DataTable, strParam selects the opening mode, and any unknown value
             ' opens a new message.
@@ -211,16 +211,16 @@ Partial Public Class NTSXXWMAI
                         'Imposta i nomi degli utenti a cui rispondere
                         oCleWmai.strTipo = "R"
                         'Carica il messaggio da Rispondere
-                        CaricaMessaggio(strFirma, strTemp1, strTemp2)
+                        CaricaMessaggio(strFirma, strA, strCc)
                         If CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp")).Trim = "" Then
                             edA.Text = CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_mitt")) & ";"
                         Else
-                            Dim strTempo() As String = CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp")).Split("<")
-                            If strTempo.Length > 1 Then
+                            Dim strIndRisp() As String = CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp")).Split("<")
+                            If strIndRisp.Length > 1 Then
                                 'Imposta il messaggio da rispondere e il mittente e il destinatario in modo adeguato
-                                edA.Text = strTempo(1).Split(">")(0).Trim & "; "
+                                edA.Text = strIndRisp(1).Split(">")(0).Trim & "; "
                             Else
-                                edA.Text = strTempo(0).Split(">")(0).Trim & "; "
+                                edA.Text = strIndRisp(0).Split(">")(0).Trim & "; "
                             End If
                         End If
                         edEm_oggetto.NTSTextDB = oApp.Tr(Me, 129012846192357441, "R: ") & CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_oggetto"))
@@ -236,24 +236,24 @@ Partial Public Class NTSXXWMAI
                         'Imposta i nomi degli utenti a cui rispondere
                         oCleWmai.strTipo = "R"
                         'Carica il messaggio da Rispondere
-                        CaricaMessaggio(strFirma, strTemp1, strTemp2)
+                        CaricaMessaggio(strFirma, strA, strCc)
                         If CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp")).Trim = "" Then
-                            ' strTemp1 and strTemp2, as left by CaricaMessaggio, add the other
+                            ' strA and strCc, as left by CaricaMessaggio, add the other
                             ' recipients to To and Cc.
-                            edA.Text = CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_mitt")) & "; " & strTemp1
+                            edA.Text = CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_mitt")) & "; " & strA
                         Else
-                            Dim strTempo() As String = CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp")).Split("<")
-                            If strTempo.Length > 1 Then
+                            Dim strIndRisp() As String = CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_indrisp")).Split("<")
+                            If strIndRisp.Length > 1 Then
                                 'Imposta il messaggio da rispondere e il mittente e il destinatario in modo adeguato
-                                edA.Text = strTempo(1).Split(">")(0).Trim & "; "
+                                edA.Text = strIndRisp(1).Split(">")(0).Trim & "; "
                             Else
-                                edA.Text = strTempo(0).Split(">")(0).Trim & "; "
+                                edA.Text = strIndRisp(0).Split(">")(0).Trim & "; "
                             End If
                             'Aggiunge gli altri indirizzi
-                            edA.Text &= strTemp1
+                            edA.Text &= strA
                         End If
                         'Aggiunge gli altri indirizzi in Cc
-                        edCc.Text = strTemp2
+                        edCc.Text = strCc
                         'Toglie eventuali doppi
                         oCleWmai.TogliDoppi(edA.Text, oCallParams.strPar2)
                         oCleWmai.TogliDoppi(edCc.Text, oCallParams.strPar2)
@@ -268,7 +268,7 @@ Partial Public Class NTSXXWMAI
                     Case "Inoltro"
                         oCleWmai.strTipo = "I"
                         'Carica il messaggio da Inoltrare
-                        CaricaMessaggio(strFirma, strTemp1, strTemp2)
+                        CaricaMessaggio(strFirma, strA, strCc)
                         edEm_oggetto.NTSTextDB = oApp.Tr(Me, 129012846413608857, "I: ") & CLN__STD.NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_oggetto"))
                         ' Only attachments with no content id are re-attached. Rows that have an
                         ' ema_cid are skipped.
@@ -319,12 +319,12 @@ Partial Public Class NTSXXWMAI
 
                     Case "CaricaEmail"
                         'Carica il messaggio
-                        CaricaEmail(dtPerson)
+                        CaricaEmail(dttMitt)
 
                     Case "SpedisciEmail"
                         'Carica il messaggio e avvia l'attesa per la spedizione
                         Me.oParent.Opacity = 0
-                        CaricaEmail(dtPerson)
+                        CaricaEmail(dttMitt)
                         Dim Tmr As New System.Windows.Forms.Timer
                         Tmr.Interval = 5000
                         AddHandler Tmr.Tick, AddressOf tmWait_Tick
@@ -444,35 +444,35 @@ Partial Public Class NTSXXWMAI
             Else
                 ' ctlPar1 carries a prepared message as a DataTable. Only row 0 is read, and it
                 ' must have the em_* columns below plus a, cc, html, testo and allegati.
-                dtMitt = oCallParams.ctlPar1
+                dttMessaggio = oCallParams.ctlPar1
                 oCleWmai.LeggiStrutturaDB(dsWmai)
                 dcWmai.DataSource = dsWmai.Tables("EMAILS")
                 Bindcontrols()
 
                 'Assegnatione dei settaggi del rubrica
                 With dsWmai.Tables("EMAILS").Rows(0)
-                    .Item("codditt") = dtMitt.Rows(0).Item("codditt")
-                    .Item("em_tipork") = dtMitt.Rows(0).Item("em_tipork")
-                    .Item("em_numcontr") = dtMitt.Rows(0).Item("em_numcontr")
-                    .Item("em_anno") = dtMitt.Rows(0).Item("em_anno")
-                    .Item("em_serie") = dtMitt.Rows(0).Item("em_serie")
-                    .Item("em_numord") = dtMitt.Rows(0).Item("em_numord")
-                    .Item("em_vers") = dtMitt.Rows(0).Item("em_vers")
-                    .Item("em_numrata") = dtMitt.Rows(0).Item("em_numrata")
-                    .Item("em_codchia") = dtMitt.Rows(0).Item("em_codchia")
-                    .Item("em_codoppo") = dtMitt.Rows(0).Item("em_codoppo")
-                    .Item("em_codcrac") = dtMitt.Rows(0).Item("em_codcrac")
-                    .Item("em_oggetto") = dtMitt.Rows(0).Item("em_oggetto")
-                    .Item("em_richric") = dtMitt.Rows(0).Item("em_richric")
+                    .Item("codditt") = dttMessaggio.Rows(0).Item("codditt")
+                    .Item("em_tipork") = dttMessaggio.Rows(0).Item("em_tipork")
+                    .Item("em_numcontr") = dttMessaggio.Rows(0).Item("em_numcontr")
+                    .Item("em_anno") = dttMessaggio.Rows(0).Item("em_anno")
+                    .Item("em_serie") = dttMessaggio.Rows(0).Item("em_serie")
+                    .Item("em_numord") = dttMessaggio.Rows(0).Item("em_numord")
+                    .Item("em_vers") = dttMessaggio.Rows(0).Item("em_vers")
+                    .Item("em_numrata") = dttMessaggio.Rows(0).Item("em_numrata")
+                    .Item("em_codchia") = dttMessaggio.Rows(0).Item("em_codchia")
+                    .Item("em_codoppo") = dttMessaggio.Rows(0).Item("em_codoppo")
+                    .Item("em_codcrac") = dttMessaggio.Rows(0).Item("em_codcrac")
+                    .Item("em_oggetto") = dttMessaggio.Rows(0).Item("em_oggetto")
+                    .Item("em_richric") = dttMessaggio.Rows(0).Item("em_richric")
                 End With
 
-                edA.Text = CLN__STD.NTSCStr(dtMitt.Rows(0).Item("a"))
-                edCc.Text = CLN__STD.NTSCStr(dtMitt.Rows(0).Item("cc"))
+                edA.Text = CLN__STD.NTSCStr(dttMessaggio.Rows(0).Item("a"))
+                edCc.Text = CLN__STD.NTSCStr(dttMessaggio.Rows(0).Item("cc"))
 
-                If CLN__STD.NTSCStr(dtMitt.Rows(0).Item("html")).Trim <> "" And Not CLN__STD.IsBis Then
+                If CLN__STD.NTSCStr(dttMessaggio.Rows(0).Item("html")).Trim <> "" And Not CLN__STD.IsBis Then
                     tlbHtml.Checked = True
 
-                    strHtml = CLN__STD.NTSCStr(dtMitt.Rows(0).Item("html"))
+                    strHtml = CLN__STD.NTSCStr(dttMessaggio.Rows(0).Item("html"))
 
                     Dim ieVer As Integer
 
@@ -499,16 +499,16 @@ Partial Public Class NTSXXWMAI
 
                 Else
                     tlbHtml.Checked = False
-                    edTesto.Text = HtmlToText(CLN__STD.NTSCStr(dtMitt.Rows(0).Item("testo")))
+                    edTesto.Text = HtmlToText(CLN__STD.NTSCStr(dttMessaggio.Rows(0).Item("testo")))
                 End If
 
                 'Allegati
-                If CLN__STD.NTSCStr(dtMitt.Rows(0).Item("allegati")).Trim <> "" Then
+                If CLN__STD.NTSCStr(dttMessaggio.Rows(0).Item("allegati")).Trim <> "" Then
                     ' Each path in the ";"-separated list is split on both "\" and "/", and the
                     ' folder is rebuilt with "\" and a trailing separator. For example
                     ' "C:/doc/a.pdf" gives folder "C:\doc\" and file "a.pdf", while a bare name
                     ' gives an empty folder.
-                    Dim strallegati() As String = CLN__STD.NTSCStr(dtMitt.Rows(0).Item("allegati")).Split(";")
+                    Dim strallegati() As String = CLN__STD.NTSCStr(dttMessaggio.Rows(0).Item("allegati")).Split(";")
                     Dim k As Integer
                     Dim strNomeFile As String
                     Dim strAleg() As String
@@ -566,11 +566,11 @@ Partial Public Class NTSXXWMAI
                     End If
                 ElseIf oCleWmai.lBozza = 0 Then
                     ' A loaded draft (lBozza) keeps the sender that CaricaEmail selected.
-                    Dim dt As DataTable = cbEm_mitt.DataSource
-                    For i = 0 To dt.Rows.Count - 1
+                    Dim dttMittenti As DataTable = cbEm_mitt.DataSource
+                    For i = 0 To dttMittenti.Rows.Count - 1
                         ' The loop does not stop at the first match, so the last sender of the
                         ' current company is selected.
-                        If CLN__STD.NTSCStr(dt.Rows(i).Item("codditt")).ToLower.Contains(" - " & strDitta.ToLower) Then
+                        If CLN__STD.NTSCStr(dttMittenti.Rows(i).Item("codditt")).ToLower.Contains(" - " & strDitta.ToLower) Then
                             cbEm_mitt.SelectedIndex = i
                         End If
                     Next
