@@ -147,15 +147,15 @@ Partial Public Class NTSXXWMAI
             edEm_oggetto.NTSSetParam(oMenu, oApp.Tr(Me, 128963600872963833, "Oggetto"), 0)
             'riduco la grandezza delle icone
             If oApp.bTouchScreen And oApp.bBigChar Then
-                Dim bmmp As Bitmap = Nothing
+                Dim bmpRidotta As Bitmap = Nothing
                 For i As Integer = 0 To NtsBarManager1.Items.Count - 1
                     If NtsBarManager1.Items(i).Glyph IsNot Nothing Then
                         ' The resized copy is built before the original glyph is disposed, because
                         ' the copy is made from it.
-                        bmmp = New Bitmap(CType(NtsBarManager1.Items(i).Glyph, Bitmap), 26, 26)
+                        bmpRidotta = New Bitmap(CType(NtsBarManager1.Items(i).Glyph, Bitmap), 26, 26)
                         NtsBarManager1.Items(i).Glyph.Dispose()
                         NtsBarManager1.Items(i).Glyph = Nothing
-                        NtsBarManager1.Items(i).Glyph = bmmp
+                        NtsBarManager1.Items(i).Glyph = bmpRidotta
                     End If
                 Next
             End If
