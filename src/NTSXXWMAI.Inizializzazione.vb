@@ -62,7 +62,6 @@ Partial Public Class NTSXXWMAI
 
     'evento di apertura della maschera di possibilità cambio ditta
     Public Sub GestisciEventiEntity(ByVal sender As Object, ByRef e As NTSEventArgs)
-        Dim c As Control = Nothing
         Try
             Select Case e.TipoEvento
                 Case "CHECKCAMBIODITTA"

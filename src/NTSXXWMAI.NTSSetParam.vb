@@ -411,8 +411,7 @@ Partial Public Class NTSXXWMAI
                         If Not CLN__STD.IsBis Then
                             ' The signature page is encoded with the system default ANSI code page
                             ' before being streamed into wbTmp.
-                            Dim st As New System.IO.MemoryStream(System.Text.Encoding.Default.GetBytes(strFirma.ToCharArray))
-                            wbTmp.DocumentStream = st
+                            wbTmp.DocumentStream = New System.IO.MemoryStream(System.Text.Encoding.Default.GetBytes(strFirma.ToCharArray))
                         Else
                             edTesto.Text = Me.HtmlToText(strFirma)
                         End If
@@ -485,8 +484,7 @@ Partial Public Class NTSXXWMAI
                         System.Diagnostics.FileVersionInfo.GetVersionInfo( _
                         "c:\windows\system32\ieframe.dll")
 
-                        Dim version As String = versionInfo.ProductVersion()
-                        ieVer = CLN__STD.NTSCInt(version.Split(".")(0))
+                        ieVer = CLN__STD.NTSCInt(versionInfo.ProductVersion.Split(".")(0))
                     Catch ex As Exception
                         ieVer = 8
                     End Try
