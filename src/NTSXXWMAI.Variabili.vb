@@ -26,21 +26,12 @@ Partial Class NTSXXWMAI
 #Region "Variabili"
 
 #Region "NTSBarButtonItem"
-	''' <summary>
-	''' Declaring a field WithEvents lets methods bind to its events with Handles clauses. Assigning
-	''' a new object to the field moves those bindings to it, and assigning Nothing detaches them,
-	''' so replace a control through its field rather than behind it.
-	''' </summary>
 	Public WithEvents tlbZoom As NTSBarButtonItem
     Public WithEvents tlbCancella As NTSBarButtonItem
     Public WithEvents tlbRipristina As NTSBarButtonItem
 #End Region
 
 #Region "NTSPanel"
-    ''' <summary>
-    ''' Regions here group fields by control type only. The same region name appears more than once,
-    ''' which has no effect on compilation.
-    ''' </summary>
     Public WithEvents pnMessaggio As NTSPanel
     Public WithEvents pnAllegati As NTSPanel
 #End Region
@@ -52,10 +43,6 @@ Partial Class NTSXXWMAI
 #End Region
 
 #Region "NTSXXEDEM"
-    ''' <summary>
-    ''' These fields are Public, so code outside this class can read or reassign them. Reassigning
-    ''' one rewires its Handles bindings just as an assignment inside the class would.
-    ''' </summary>
     Public WithEvents ceEditor As NTSXXEDEM
 #End Region
 

@@ -29,18 +29,11 @@ Partial Public Class NTSXXWMAI
     'UserControl esegue l'override del metodo Dispose per pulire l'elenco dei componenti.
     <System.Diagnostics.DebuggerNonUserCode()> _
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-        ' The Finally makes sure the base class is disposed even when disposing the child
-        ' components throws. Without it, the inherited cleanup would be skipped on that error.
         Try
-            ' Components are released only on an explicit Dispose (disposing = True). On the
-            ' finalizer path they may already have been finalized, so they are left alone.
-            ' components stays Nothing when the designer added nothing that needs disposing.
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
         Finally
-            ' This runs on every path and passes the same flag on, so the base control still frees
-            ' its own handle and resources.
             MyBase.Dispose(disposing)
         End Try
     End Sub
@@ -48,10 +41,6 @@ Partial Public Class NTSXXWMAI
     'Richiesto da Progettazione Windows Form
     Private components As System.ComponentModel.IContainer
 
-    ''' <summary>
-    ''' WithEvents makes any Handles clauses on these fields attach automatically. Assigning a new
-    ''' control to a field moves that wiring to the new instance and detaches the old one.
-    ''' </summary>
     Public WithEvents pnInfo As SytaVan.NTSPanel
     Public WithEvents pnTutto As SytaVan.NTSPanel
     Public WithEvents lbXx_nomemitt As SytaVan.NTSLabel
