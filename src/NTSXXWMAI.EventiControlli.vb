@@ -11,10 +11,10 @@ Partial Public Class NTSXXWMAI
         Try
             Dim ArgsCustom As New ArrayList(New Object() {lLead, bGenera, lOrganig})
             Dim ApplicaCustom As Boolean = oParent.CustomClass
-            Dim ico2 As Object = Nothing
+            Dim oRisultato As Object = Nothing
             ' When a custom implementation handles the call, its result is returned and no
             ' activity number is reserved.
-            If CheckInvokeCustomFunction(ApplicaCustom, Me, Reflection.MethodInfo.GetCurrentMethod, ArgsCustom, ico2) Then Return CBool(ico2)
+            If CheckInvokeCustomFunction(ApplicaCustom, Me, Reflection.MethodInfo.GetCurrentMethod, ArgsCustom, oRisultato) Then Return CBool(oRisultato)
             oPar = New CLE__CLDP
             Dim lNumAttivita As Integer
             ' The activity number is reserved before the child form opens. If that fails,
@@ -75,8 +75,8 @@ Partial Public Class NTSXXWMAI
         Try
             Dim ArgsCustom As New ArrayList(New Object() {lLead, bGenera, lOrganig})
             Dim ApplicaCustom As Boolean = oParent.CustomClass
-            Dim ico2 As Object = Nothing
-            If CheckInvokeCustomFunction(ApplicaCustom, Me, Reflection.MethodInfo.GetCurrentMethod, ArgsCustom, ico2) Then Return CBool(ico2)
+            Dim oRisultato As Object = Nothing
+            If CheckInvokeCustomFunction(ApplicaCustom, Me, Reflection.MethodInfo.GetCurrentMethod, ArgsCustom, oRisultato) Then Return CBool(oRisultato)
             oPar = New CLE__CLDP
             Dim lNumAttivita As Integer
             If Not oCleWmai.CractNuma(lNumAttivita) Then Return False
@@ -230,16 +230,16 @@ Partial Public Class NTSXXWMAI
     End Sub
 
     Overridable Sub cbEm_mitt_SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cbEm_mitt.SelectedValueChanged
-        Dim strNewText As String = ""
-        Dim strOldText As String = ""
+        Dim strNuovoHTML As String = ""
+        Dim strFirma As String = ""
         Dim strHTML As String = ""
         Dim strMsgErr As String = ""
         Try
             ' Skipped when no sender is selected or while bSaltaEventi suppresses events.
             If Not (Not cbEm_mitt.SelectedValue Is Nothing AndAlso Not bSaltaEventi) Then Exit Sub
-            ' strOldText receives the signature read for the selected sender. The change is
+            ' strFirma receives the signature read for the selected sender. The change is
             ' dropped if it cannot be read.
-            If Not oCleWmai.LeggiFirma(NTSCStr(cbEm_mitt.EditValue), strOldText) Then Exit Sub
+            If Not oCleWmai.LeggiFirma(NTSCStr(cbEm_mitt.EditValue), strFirma) Then Exit Sub
             If Not IsBis() Then
                 ' Before the document has loaded, Body is Nothing. The HTML is then read from,
                 ' and written back to, DocumentText instead.
@@ -249,23 +249,23 @@ Partial Public Class NTSXXWMAI
                     strHTML = ceEditor.wbEmail.Document.Body.InnerHtml
                 End If
                 ' If the swap fails, the editor content is left untouched.
-                If Not oCleWmai.CambiaFirma(strHTML, strOldText, strNewText) Then Exit Sub
+                If Not oCleWmai.CambiaFirma(strHTML, strFirma, strNuovoHTML) Then Exit Sub
                 If ceEditor.wbEmail.Document.Body Is Nothing Then
-                    ceEditor.wbEmail.DocumentText = strNewText
+                    ceEditor.wbEmail.DocumentText = strNuovoHTML
                 Else
-                    ceEditor.wbEmail.Document.Body.InnerHtml = strNewText
+                    ceEditor.wbEmail.Document.Body.InnerHtml = strNuovoHTML
                 End If
             Else
                 oApp.MsgBoxInfo(oApp.Tr(Me, 130518132323243840, "Funzionalità di cambio Firma al cambio del mittente non disponibile con SBC. La nuova firma verrà accodata"))
-                If strOldText <> "" Then
+                If strFirma <> "" Then
                     ' The signature is wrapped between the IFIRM/FFIRM markers and reduced to
                     ' text. An empty signature still appends two blank lines.
-                    strOldText = "<html><body><br><!-- IFIRM --><br><br>" & vbCrLf & strOldText & "<!-- FFIRM --></body></html>"
+                    strFirma = "<html><body><br><!-- IFIRM --><br><br>" & vbCrLf & strFirma & "<!-- FFIRM --></body></html>"
                 Else
-                    strOldText = "<html><body></body></html>"
+                    strFirma = "<html><body></body></html>"
                 End If
-                strOldText = HtmlToText(strOldText)
-                edTesto.Text &= vbCrLf & vbCrLf & strOldText
+                strFirma = HtmlToText(strFirma)
+                edTesto.Text &= vbCrLf & vbCrLf & strFirma
             End If
         Catch ex As Exception
             strMsgErr = GestError(ex, Me)
