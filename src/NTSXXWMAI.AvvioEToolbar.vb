@@ -111,17 +111,17 @@ Partial Public Class NTSXXWMAI
 
     Public Overridable Sub CaricaCombo()
         Dim dt As New DataTable
-        Dim Dtemissioni As DataTable = Nothing
+        Dim dttDitte As DataTable = Nothing
 
         Dim strError As String
 
         Try
-            ' DittePossibili must fill Dtemissioni; AcceptChanges clears the added-row state of
+            ' DittePossibili must fill dttDitte; AcceptChanges clears the added-row state of
             ' what it returns.
-            oCleWmai.DittePossibili(Dtemissioni)
-            Dtemissioni.AcceptChanges()
+            oCleWmai.DittePossibili(dttDitte)
+            dttDitte.AcceptChanges()
 
-            cbCodditt.DataSource = Dtemissioni
+            cbCodditt.DataSource = dttDitte
             cbCodditt.ValueMember = "codditt"
             cbCodditt.DisplayMember = "codditt"
 

@@ -53,8 +53,8 @@ Partial Public Class NTSXXWMAI
 	
 	Public Overridable Sub ThreadAttesa()
 		
-		Dim d As TDelegate
-		Dim p As ParamDelegate
+		Dim oAzione As TDelegate
+		Dim oMostraErrore As ParamDelegate
 		
 		Try
 			
@@ -80,27 +80,27 @@ Partial Public Class NTSXXWMAI
 			' Each outcome is marshalled to the UI thread with Invoke, because this loop runs off
 			' it.
 			If oCleWmai.lFineThread = 2 Then 'Successo. Quindi chiudo il pannello e mostro i form figli
-				d = AddressOf Chiudi
+				oAzione = AddressOf Chiudi
 				Try
-					Me.Invoke(d)
+					Me.Invoke(oAzione)
 				Catch ex As Exception
 				End Try
 				
 			ElseIf oCleWmai.lFineThread = 1 Then 'Errore. Ripristino tutto senza chiudere niente e segnalo gli errori.
-				p = AddressOf NTSMemo
-				Invoke(p, New Object() {oCleWmai.strLastError})
+				oMostraErrore = AddressOf NTSMemo
+				Invoke(oMostraErrore, New Object() {oCleWmai.strLastError})
 				
 				' Errors still queued after the last drain are discarded here, so they are not
 				' reported again on a later send.
 				oCleWmai.oException.Clear()
 				oCleWmai.strInfoError.Clear()
 				
-				d = AddressOf Riattiva
-				Me.Invoke(d)
+				oAzione = AddressOf Riattiva
+				Me.Invoke(oAzione)
 			Else
 				Call oApp.MsgBoxErr(oApp.Tr(Me, 128970723041875000 ,"Invio e-mail fallito."))
-				d = AddressOf Riattiva
-				Me.Invoke(d)
+				oAzione = AddressOf Riattiva
+				Me.Invoke(oAzione)
 			End If
 			
 		Catch ex As Exception
