@@ -37,7 +37,7 @@ Partial Public Class NTSXXWMAI
             ' Field layout: activity number (9 digits), lead (9 digits), nine zeros, date
             ' ddMMyyyy, time HHmm, em_codoppo. For example, activity 42 and lead 7 give
             ' "000000042;000000007;000000000;…".
-            oPar.strParam = lNumAttivita.ToString("000000000") & ";" & lLead.ToString.PadLeft(9, "0"c) & ";" & "".ToString.PadLeft(9, "0"c) & ";" & Now.ToString("ddMMyyyy") & ";" & Now.ToString("HHmm") & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_codoppo")) & ";"
+            oPar.strParam = lNumAttivita.ToString("000000000") & ";" & lLead.ToString.PadLeft(9, "0"c) & ";" & "".PadLeft(9, "0"c) & ";" & Now.ToString("ddMMyyyy") & ";" & Now.ToString("HHmm") & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_codoppo")) & ";"
             ' Only a row with em_tipork "!" carries year, series, number and version. Other
             ' rows get "0; ;0;0;", so the later fields keep the same positions.
             If NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_tipork")) = "!" Then
@@ -92,7 +92,7 @@ Partial Public Class NTSXXWMAI
 
             ' Same layout as in GeneraAttivit, but the order fields are always filled from the
             ' row, whatever em_tipork holds.
-            oPar.strParam = lNumAttivita.ToString("000000000") & ";" & lLead.ToString.PadLeft(9, "0"c) & ";" & "".ToString.PadLeft(9, "0"c) & ";" & Now.ToString("ddMMyyyy") & ";" & Now.ToString("HHmm") & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_codoppo")) & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_anno")) & ";" & NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_serie")) & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_numord")) & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_vers")) & ";" & NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_oggetto")) & ";" & strText & ";0;"
+            oPar.strParam = lNumAttivita.ToString("000000000") & ";" & lLead.ToString.PadLeft(9, "0"c) & ";" & "".PadLeft(9, "0"c) & ";" & Now.ToString("ddMMyyyy") & ";" & Now.ToString("HHmm") & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_codoppo")) & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_anno")) & ";" & NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_serie")) & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_numord")) & ";" & NTSCInt(dsWmai.Tables("EMAILS").Rows(0).Item("em_vers")) & ";" & NTSCStr(dsWmai.Tables("EMAILS").Rows(0).Item("em_oggetto")) & ";" & strText & ";0;"
             oPar.strNomProg = "BNXXWMAI"
             oPar.dPar1 = lOrganig
 

@@ -255,7 +255,7 @@ Partial Public Class NTSXXWMAI
 				If Not IsBis() Then
 					' Encoding.Default is the system ANSI code page, so characters it cannot
 					' represent are replaced when the draft is loaded.
-					Dim oMemStream As New System.IO.MemoryStream(System.Text.Encoding.Default.GetBytes(strTesto.ToString.ToCharArray()))
+					Dim oMemStream As New System.IO.MemoryStream(System.Text.Encoding.Default.GetBytes(strTesto.ToCharArray()))
 					ceEditor.wbEmail.DocumentStream = oMemStream
 				Else
 					edTesto.Text = HtmlToText(strTesto)
