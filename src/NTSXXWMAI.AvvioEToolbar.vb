@@ -56,8 +56,6 @@ Partial Public Class NTSXXWMAI
     ''' &amp; "Bob&lt;!-- FFIRM --&gt;&lt;/body&gt;&lt;/html&gt;".
     ''' </summary>
     Public Overridable Sub AvvioPersonalizzato(ByVal strFirma As String)
-        Dim stream As MemoryStream
-
         Try
             edEm_oggetto.Text = oPar.strPar3
 
@@ -70,8 +68,7 @@ Partial Public Class NTSXXWMAI
 
             If Not (IsBis()) Then
                 ' carica campo editing
-                stream = New MemoryStream(System.Text.Encoding.Default.GetBytes(strFirma.ToCharArray))
-                wbTmp.DocumentStream = stream
+                wbTmp.DocumentStream = New MemoryStream(System.Text.Encoding.Default.GetBytes(strFirma.ToCharArray))
             Else
                 ' In IsBis mode only plain text is edited, so the HTML is flattened.
                 edTesto.Text = HtmlToText(strFirma)
@@ -89,17 +86,13 @@ Partial Public Class NTSXXWMAI
     ''' only when EMAILS has at least one row.
     ''' </summary>
     Public Overridable Sub NTSXXVMAI_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
-        Dim dr As DataRow
         Try
             If Not (dsWmai Is Nothing) Then
                 If dsWmai.Tables.Count <> 0 Then
                     If dsWmai.Tables("EMAILS").Rows.Count <> 0 Then
-                        dr = dsWmai.Tables("EMAILS").Rows(0)
                         If IO.Directory.Exists(oCleWmai.strAllegatiDir & "/allegati/" & oCleWmai.strCartellaId) Then
                             IO.Directory.Delete(oCleWmai.strAllegatiDir & "/allegati/" & oCleWmai.strCartellaId, True)
                         End If
-
-                        dr = Nothing
                     End If
                 End If
             End If

@@ -255,8 +255,7 @@ Partial Public Class NTSXXWMAI
 				If Not IsBis() Then
 					' Encoding.Default is the system ANSI code page, so characters it cannot
 					' represent are replaced when the draft is loaded.
-					Dim oMemStream As New System.IO.MemoryStream(System.Text.Encoding.Default.GetBytes(strTesto.ToCharArray()))
-					ceEditor.wbEmail.DocumentStream = oMemStream
+					ceEditor.wbEmail.DocumentStream = New System.IO.MemoryStream(System.Text.Encoding.Default.GetBytes(strTesto.ToCharArray()))
 				Else
 					edTesto.Text = HtmlToText(strTesto)
 				End If
@@ -297,7 +296,6 @@ Partial Public Class NTSXXWMAI
 	
 	Public Overridable Function CaricaMessaggio(ByVal strFirma As String, ByRef strA As String, ByRef strCc As String) As Boolean
 		
-		Dim dttContatti, dttFirma, dttAllegati As New DataTable
 		Dim strTesto As String
 		Dim stmMemo As New IO.MemoryStream
 		
@@ -440,8 +438,6 @@ Partial Public Class NTSXXWMAI
 		
 		Dim dttCrac As New DataTable
 		Dim oCalls As New CLE__CLDP
-		Dim dtrRow As New Object
-		Dim strBlocco As String = ""
 				
 		Try
 			
