@@ -173,7 +173,6 @@ Partial Public Class NTSXXWMAI
             End If
 
 
-            ' Comparisons bind tighter than And, so this is ((mask And 32) <> 0) And bAbilitaCs.
             If (oMenu.ModuliExtDittaDitt(strDitta) And 32) <> 0 And bAbilitaCs Then
                 dt.Rows.Add("Contratti (CS)", "§")
                 dt.Rows.Add("Chiamate (CS)", "*")
