@@ -48,22 +48,22 @@ Partial Public Class NTSXXWMAI
         Try
             Dim i As Integer
             Dim lLeft As Integer
-            Dim lWidht As Integer
-            Dim bEsci As Boolean = True
+            Dim lWidth As Integer
+            Dim bUltimaRiga As Boolean = True
             Dim lTop As Integer
 
             For i = 0 To pnAllegati.Controls.Count - 1
                 ' Every control in pnAllegati needs a Tag, since ToString is called on it.
                 ' Only the first control of a pair carries the file path.
                 If pnAllegati.Controls(i).Tag.ToString() = strFilePath Then
-                    lWidht = pnAllegati.Controls(i).Width
+                    lWidth = pnAllegati.Controls(i).Width
                     lLeft = pnAllegati.Controls(i).Left
                     pnAllegati.Controls.Remove(pnAllegati.Controls(i))
                     ' Removing the control at i moves the next control into index i, so this
                     ' reads its companion. Each attachment is a pair of controls, and both
                     ' widths are summed. The matched control must not be the last one in the
                     ' panel.
-                    lWidht += pnAllegati.Controls(i).Width
+                    lWidth += pnAllegati.Controls(i).Width
                     lTop = pnAllegati.Controls(i).Top
                     pnAllegati.Controls.Remove(pnAllegati.Controls(i))
                     Exit For
@@ -81,17 +81,17 @@ Partial Public Class NTSXXWMAI
 
             '/// SE ESISTONO ALTRI RIFERIMENTI PER QUELLA STRINGA AL DI LA DI QUELLO INSERITO ANCHE 1 SOLO IN UN'ALTRA RIGA DELLA COLONNA ALLORA DETTA DIMENSIONE NON VIENE TOLTA DAL TOTALE
             For i = 0 To pnAllegati.Controls.Count - 1
-                ' If any remaining control lies more than 5 px below the removed row, bEsci
+                ' If any remaining control lies more than 5 px below the removed row, bUltimaRiga
                 ' goes False and lDimAll keeps the removed width.
                 If lTop + 5 < pnAllegati.Controls(i).Top Then
-                    bEsci = False
+                    bUltimaRiga = False
                     Exit For
                 End If
             Next
 
 
             '/// VENIEGUE TOLTO COMUNQUE QUESTA DIMENSIONE DAL TOTALE
-            If bEsci Then lDimAll -= lWidht
+            If bUltimaRiga Then lDimAll -= lWidth
 
             '/// SCALARE INDIETRO GLI ALTRI LINK DELL'ALTRA COLONNA
             For i = 0 To pnAllegati.Controls.Count - 1
@@ -99,7 +99,7 @@ Partial Public Class NTSXXWMAI
                 ' the removed pair move left. Example: removed width 120 at Left 10 moves a
                 ' link at Left 200 to 80.
                 If pnAllegati.Controls(i).Top <= lTop And pnAllegati.Controls(i).Top > lTop - 5 And pnAllegati.Controls(i).Left > lLeft Then
-                    pnAllegati.Controls(i).Left -= lWidht
+                    pnAllegati.Controls(i).Left -= lWidth
                 End If
             Next
 
@@ -123,7 +123,7 @@ Partial Public Class NTSXXWMAI
             AbilitaDisabilitaCambioDitta()
 
             Dim lIndex As Integer
-            Dim lWidht As Integer
+            Dim lWidth As Integer
             Dim lTop As Integer
             Dim lLeft As Integer
 
@@ -131,7 +131,7 @@ Partial Public Class NTSXXWMAI
             ' width is taken back.
             For lIndex = 0 To pnFitt.Controls.Count - 1
                 If NTSCInt(pnFitt.Controls(lIndex).Tag) = Me.lContatto Then
-                    lWidht += pnFitt.Controls(lIndex).Width
+                    lWidth += pnFitt.Controls(lIndex).Width
                     lTop = pnFitt.Controls(lIndex).Top
                     lLeft = pnFitt.Controls(lIndex).Left
                     pnFitt.Controls.Remove(pnFitt.Controls(lIndex))
@@ -142,7 +142,7 @@ Partial Public Class NTSXXWMAI
             '/// SCALARE INDIETRO GLI ALTRI LINK DELL'ALTRA COLONNA
             For lIndex = 0 To pnFitt.Controls.Count - 1
                 If pnFitt.Controls(lIndex).Top <= lTop And pnFitt.Controls(lIndex).Top > lTop - 5 And pnFitt.Controls(lIndex).Left > lLeft Then
-                    pnFitt.Controls(lIndex).Left -= lWidht
+                    pnFitt.Controls(lIndex).Left -= lWidth
                 End If
             Next
 
@@ -448,18 +448,18 @@ Partial Public Class NTSXXWMAI
                 End If
             End If
 
-            Dim dt() As DataRow
+            Dim drProposti() As DataRow
 
             If IsNumeric(strAutoComp) Then
                 ' Numeric text shows every cached row with no LIKE filter.
-                dt = dttProposto.Select("")
+                drProposti = dttProposto.Select("")
             Else
                 'SE NON E' CAMBIATA LA PRIMA PARTE ALLORA SI VA DIRETTAMENTE A SELEZIONARE IL FILTRO DI CONTROLLO
-                dt = dttProposto.Select("xx_proposto LIKE " + CStrSQL("%" + strAutoComp + "%") + " OR xx_descr LIKE " + CStrSQL("%" + strAutoComp + "%") + " OR xx_descr2 LIKE " + CStrSQL("%" + strAutoComp + "%"))
+                drProposti = dttProposto.Select("xx_proposto LIKE " + CStrSQL("%" + strAutoComp + "%") + " OR xx_descr LIKE " + CStrSQL("%" + strAutoComp + "%") + " OR xx_descr2 LIKE " + CStrSQL("%" + strAutoComp + "%"))
             End If
 
             '/// CONTROLLERE SE LA RICERCA HA PRODOTTO QUALCHE RISULTATO E SE CI SONO PROPOSTI DA POTER POPOLARE NELLA LISTA
-            If dt.Length = 0 Then
+            If drProposti.Length = 0 Then
                 ' With no matching rows the list is hidden and Enter goes back to acting as
                 ' Tab.
                 lsbProposta.Visible = False
@@ -477,7 +477,7 @@ Partial Public Class NTSXXWMAI
             ' 20 shifts the list 98 px right of the combo. Top is 2 px below the value passed
             ' in.
             lsbProposta.Top = lTop + 2
-            For Each dr As DataRow In dt
+            For Each dr As DataRow In drProposti
                 If NTSCStr(dr("xx_proposto")).Trim() <> "" Then
                     Dim strDescr As String = ""
                     If NTSCStr(dr("xx_descr")).Trim() <> "" Then strDescr = " - " + NTSCStr(dr("xx_descr"))

@@ -195,7 +195,7 @@ Partial Public Class NTSXXWMAI
     ''' Adds one label to pnFitt at (lDim, lAlt) and advances lDim by its width. A type other than
     ''' I, E or X gives a label with no text.
     ''' </summary>
-    Public Overridable Function PosizionaFitt(ByVal strEmail As String, ByVal strDest As String, ByVal lAltezza As Integer, ByRef lDim As Integer, ByRef lAlt As Integer, ByVal strTipoDest As String, ByVal lCount As Integer) As Boolean
+    Public Overridable Function PosizionaFitt(ByVal strEmail As String, ByVal strDest As String, ByVal lAltezza As Integer, ByRef lDim As Integer, ByRef lAlt As Integer, ByVal strTipoDest As String, ByVal lRiga As Integer) As Boolean
         Dim strMessaggio As String
         Try
             Me.pnFitt.Controls.Add(New NTSLabel)
@@ -217,7 +217,7 @@ Partial Public Class NTSXXWMAI
                     CType(Me.pnFitt.Controls(Me.pnFitt.Controls.Count - 1), NTSLabel).BackColor = Color.Transparent
 
             End Select
-            Me.pnFitt.Controls(Me.pnFitt.Controls.Count - 1).Tag = lCount
+            Me.pnFitt.Controls(Me.pnFitt.Controls.Count - 1).Tag = lRiga
 
             'se supera la larghezza lo sposto nella riga seguente
             If lDim + Me.pnFitt.Controls.Item(Me.pnFitt.Controls.Count - 1).Width > pnFitt.Width Then

@@ -248,7 +248,7 @@ Partial Public Class NTSXXWMAI
         Dim frmAlle As FRM__ALLE = Nothing
         Dim cldp As New CLE__CLDP
         Dim lErrore As Integer = 0
-        Dim dt0 As New DataTable
+        Dim dttAllegati As New DataTable
         Try
             If CLN__STD.IsBis() Then
                 frmAlle = NTSNewFormModal("FRM__ALLE")
@@ -257,11 +257,11 @@ Partial Public Class NTSXXWMAI
                 frmAlle.bAllegati = False
                 ' The dialog gets an empty ALLEGATI table with the columns it reads (file and row
                 ' number). It is dropped with the data set once the dialog closes.
-                dt0.Columns.Add("xx_alle", GetType(String))
-                dt0.Columns.Add("xx_riga", GetType(Integer))
-                dt0.TableName = "ALLEGATI"
-                dt0.AcceptChanges()
-                frmAlle.dsAlle.Tables.Add(dt0)
+                dttAllegati.Columns.Add("xx_alle", GetType(String))
+                dttAllegati.Columns.Add("xx_riga", GetType(Integer))
+                dttAllegati.TableName = "ALLEGATI"
+                dttAllegati.AcceptChanges()
+                frmAlle.dsAlle.Tables.Add(dttAllegati)
                 frmAlle.ShowDialog()
                 frmAlle.dsAlle.Dispose()
                 frmAlle.dsAlle = Nothing
@@ -343,7 +343,7 @@ Partial Public Class NTSXXWMAI
     End Sub
 
     Public Overridable Function AllegaFile(ByVal strFolder As String, ByVal lRiga As Integer, ByVal strNomeFile As String, Optional ByVal bTrasc As Boolean = True) As Boolean
-        Dim nGBytes As Integer
+        Dim lKBytes As Integer
         Dim infoReader As System.IO.FileInfo
         Dim pcbAllegati As New NTSPictureBox
         Dim lblNomeFile As New NTSLabel
@@ -383,7 +383,7 @@ Partial Public Class NTSXXWMAI
             End If
             infoReader = New System.IO.FileInfo(strFileAlle)
             ' Size shown in KB. For example, 2048 bytes gives 2.
-            nGBytes = CLN__STD.NTSCInt(infoReader.Length / 1024)
+            lKBytes = CLN__STD.NTSCInt(infoReader.Length / 1024)
             If Not CLN__STD.IsBis() Then
                 Try
                     strFileName = strFileAlle
@@ -406,7 +406,7 @@ Partial Public Class NTSXXWMAI
                 AddHandler pcbAllegati.MouseMove, AddressOf File_MouseMove
                 pcbAllegati.Left = lDimAll
                 pnAllegati.Controls.Add(lblNomeFile)
-                lblNomeFile.Text = strNomeFile & " (" & nGBytes & " KB)"
+                lblNomeFile.Text = strNomeFile & " (" & lKBytes & " KB)"
                 lblNomeFile.AutoSize = True
                 ' The check runs after AutoSize and Text are set, so Width is the label's real
                 ' width. The extra 20 is the icon slot in front of the label. If the pair would
