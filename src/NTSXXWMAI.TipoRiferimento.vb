@@ -246,8 +246,6 @@ Partial Public Class NTSXXWMAI
     Public Overridable Sub cmdRiferimenti_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdRiferimenti.Click
         Dim frmForm As FRMXXCOC1 = Nothing
         Dim frmAlle As FRM__ALLE = Nothing
-        Dim cldp As New CLE__CLDP
-        Dim lErrore As Integer = 0
         Dim dttAllegati As New DataTable
         Try
             If CLN__STD.IsBis() Then
@@ -347,7 +345,7 @@ Partial Public Class NTSXXWMAI
         Dim infoReader As System.IO.FileInfo
         Dim pcbAllegati As New NTSPictureBox
         Dim lblNomeFile As New NTSLabel
-        Dim strFileName, strFileAlle As String
+        Dim strFileAlle As String
         Try
             If strNomeFile.IndexOf("<BNET_EMAIL_ALLEGATA_") > -1 Then
                 ' The number is read from index 21, just past the 21-character prefix, up to the
@@ -386,8 +384,7 @@ Partial Public Class NTSXXWMAI
             lKBytes = CLN__STD.NTSCInt(infoReader.Length / 1024)
             If Not CLN__STD.IsBis() Then
                 Try
-                    strFileName = strFileAlle
-                    Dim ico As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strFileName)
+                    Dim ico As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(strFileAlle)
                     pcbAllegati.Image = ico.ToBitmap
                     ico.Dispose()
                     pcbAllegati.Size = New System.Drawing.Size(20, 20)
