@@ -298,7 +298,6 @@ Partial Public Class NTSXXWMAI
             ' Only plain Ctrl+V is caught. Ctrl+Shift+V has different Modifiers and falls through.
             If e.KeyCode = Keys.V And e.Modifiers = Keys.Control Then
                 ' The processed text is appended at the end of the box, wherever the caret is.
-                ' Handled keeps the key from reaching the control's own handling.
                 edCcn.Text &= ElaboraDestCtrlV()
                 e.Handled = True
             End If
