@@ -43,10 +43,6 @@ Partial Public Class FRMXXSEDE
 	Public bOk As Boolean = False
 #End Region
 
-       ''' <summary>
-       ''' DebuggerNonUserCode makes the debugger step over this constructor when Just My Code is
-       ''' enabled.
-       ''' </summary>
        <System.Diagnostics.DebuggerNonUserCode()>
        Public Sub New()
        End Sub
@@ -108,17 +104,11 @@ Partial Public Class FRMXXSEDE
 
        <System.Diagnostics.DebuggerNonUserCode()>
        Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
-           ' When called with disposing False (from finalization), only the base class runs,
-           ' because other managed objects may already have been finalized.
            If disposing Then
-               ' components stays Nothing if no designer-managed component was ever added, so
-               ' this check avoids a null reference on disposal.
                If (Not components Is Nothing) Then
                    components.Dispose()
                End If
            End If
-           ' Base disposal always runs, whichever path is taken, and only after the owned
-           ' components have been released.
            MyBase.Dispose(disposing)
        End Sub
 
@@ -132,10 +122,6 @@ Partial Public Class FRMXXSEDE
        Public WithEvents cmdAnnulla As NTSButton
        Public WithEvents cmdRicerca As NTSButton
 
-       ''' <summary>
-       ''' The grid columns are also created with the form, so every column reference can be used
-       ''' as soon as the form is constructed.
-       ''' </summary>
        Public WithEvents og_email As New NTSGridColumn
        Public WithEvents og_coperat As New NTSGridColumn
        Public WithEvents og_descont As New NTSGridColumn
