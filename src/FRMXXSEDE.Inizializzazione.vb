@@ -51,10 +51,10 @@ Partial Public Class FRMXXSEDE
     ''' Each call attaches another handler, so call it once per entity instance, or
     ''' GestisciEventiEntity runs once per attachment for every RemoteEvent.
     ''' </summary>
-    Public Overridable Sub InitEntity(ByRef cleGsof As CLEXXWMAI)
+    Public Overridable Sub InitEntity(ByRef cleWmai As CLEXXWMAI)
 
         'ad ogni nuova apertura fix delle property
-        Me.oCleWmai = cleGsof
+        Me.oCleWmai = cleWmai
 
         'Aggancio gli eventi previsti dall'ENTITY da gestire nella maschera
         AddHandler oCleWmai.RemoteEvent, AddressOf Me.GestisciEventiEntity

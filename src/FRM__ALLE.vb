@@ -140,7 +140,7 @@ Public Class FRM__ALLE
 
 	Public Overridable Sub tlbNuovo_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbNuovo.ItemClick
 		Dim dlgFile As New NTSOpenFileDialog
-		Dim frmAlle As FRMXXCOC1
+		Dim frmCollega As FRMXXCOC1
 		Dim strPath As String = ""
 		Dim astrSplit() As String = Nothing
 		Dim strFileName As String = ""
@@ -149,7 +149,7 @@ Public Class FRM__ALLE
 
 		Dim frmCleAlle As CLE__CLDP
 
-		frmAlle = Nothing
+		frmCollega = Nothing
 		frmCleAlle = New CLE__CLDP
 		Try
 			If bAllegati = True Then
@@ -166,16 +166,16 @@ Public Class FRM__ALLE
 					Next
 				End If
 			Else
-				frmAlle = CType(NTSNewFormModal("FRMXXCOC1"), FRMXXCOC1)
-				If Not (frmAlle.Init(oMenu, Nothing, DittaCorrente, Nothing)) Then
+				frmCollega = CType(NTSNewFormModal("FRMXXCOC1"), FRMXXCOC1)
+				If Not (frmCollega.Init(oMenu, Nothing, DittaCorrente, Nothing)) Then
 					Exit Sub
 				End If
 
-				frmAlle.InitEntity(oCleWmai)
-				frmAlle.ShowDialog(Me)
+				frmCollega.InitEntity(oCleWmai)
+				frmCollega.ShowDialog(Me)
 
 				' The list is reloaded only when the linked form reports a save.
-				If frmAlle.bSalvato = True Then
+				If frmCollega.bSalvato = True Then
 					CaricaCollegati()
 				End If
 			End If
@@ -184,15 +184,15 @@ Public Class FRM__ALLE
 		Finally
 			' Finally runs also on the Exit Sub after a failed Init, so the modal form is always
 			' disposed.
-			If Not (frmAlle Is Nothing) Then
-				frmAlle.Dispose()
+			If Not (frmCollega Is Nothing) Then
+				frmCollega.Dispose()
 			End If
-			frmAlle = Nothing
+			frmCollega = Nothing
 		End Try
 	End Sub
 
 	Public Overridable Sub tlbCancella_ItemClick(ByVal sender As Object, ByVal e As DevExpress.XtraBars.ItemClickEventArgs) Handles tlbCancella.ItemClick
-		Dim nOgProgr As Integer = 0
+		Dim nRiga As Integer = 0
 
 		Try
 			If grvAlle.NTSGetCurrentDataRow Is Nothing Then Exit Sub
@@ -203,10 +203,10 @@ Public Class FRM__ALLE
 			If bAllegati = True Then
 				If grvAlle.NTSDeleteRigaCorrente(dcAlle, False, Nothing) = False Then Exit Sub
 			Else
-				nOgProgr = CLN__STD.NTSCInt(grvAlle.NTSGetCurrentDataRow("xx_riga"))
+				nRiga = CLN__STD.NTSCInt(grvAlle.NTSGetCurrentDataRow("xx_riga"))
 				' In linked mode the grid row is removed only after the reference is removed from
 				' the entity.
-				If oCleWmai.RimuoviRiferimento(nOgProgr) Then
+				If oCleWmai.RimuoviRiferimento(nRiga) Then
 					grvAlle.NTSDeleteRigaCorrente(dcAlle, False, Nothing)
 				End If
 			End If
