@@ -143,14 +143,10 @@ Public Class FRM__ALLE
 		Dim frmCollega As FRMXXCOC1
 		Dim strPath As String = ""
 		Dim astrSplit() As String = Nothing
-		Dim strFileName As String = ""
 		Dim strNomeFile As String = ""
 		Dim i As Integer = 0
 
-		Dim frmCleAlle As CLE__CLDP
-
 		frmCollega = Nothing
-		frmCleAlle = New CLE__CLDP
 		Try
 			If bAllegati = True Then
 				dlgFile.oMenu = oMenu
@@ -160,9 +156,8 @@ Public Class FRM__ALLE
 						astrSplit = strPath.Split("\/")
 						strNomeFile = astrSplit(astrSplit.Length - 1)
 						strPath = strPath.Substring(0, strPath.Length - strNomeFile.Length)
-						strFileName = strPath & strNomeFile
 						' Only the first column is filled; xx_riga stays empty in attachment mode.
-						dsAlle.Tables("ALLEGATI").Rows.Add(New Object() {strFileName})
+						dsAlle.Tables("ALLEGATI").Rows.Add(New Object() {strPath & strNomeFile})
 					Next
 				End If
 			Else
