@@ -396,7 +396,6 @@ Namespace SytaVan
     Public Function NTSDeleteRigaCorrente(ByVal dc As BindingSource, ByVal bChiedi As Boolean, ByVal o As Object) As Boolean
       Dim dr As DataRow = GetFocusedDataRow()
       If dr Is Nothing Then Return False
-      Dim e As New DevExpress.XtraGrid.Views.Base.RowAllowEventArgs(FocusedRowHandle, True)
       dr.Delete()
       dr.Table.AcceptChanges()
       Return True

@@ -296,8 +296,7 @@ Namespace SytaVan
     End Function
 
     Public Shared Function NTSCInt(ByVal o As Object) As Integer
-      Dim d As Decimal = NTSCDec(o)
-      Return CInt(Math.Truncate(d))
+      Return CInt(Math.Truncate(NTSCDec(o)))
     End Function
 
     Public Shared Function NTSCDec(ByVal o As Object) As Decimal
