@@ -227,17 +227,17 @@ Namespace SytaVan
 
     Private Sub AggiungiBinding(ByVal dc As BindingSource, ByVal ctl As Control)
       For Each c As Control In ctl.Controls
-        Dim b As INTSDbField = TryCast(c, INTSDbField)
+        Dim oCampo As INTSDbField = TryCast(c, INTSDbField)
         If TypeOf c Is NTSCheckBox Then
-          b = CType(c, NTSCheckBox).NTSText
-          CType(b, Control).BindingContext = BindingContext
+          oCampo = CType(c, NTSCheckBox).NTSText
+          CType(oCampo, Control).BindingContext = BindingContext
         End If
-        If b IsNot Nothing AndAlso b.NTSDbField.Contains(".") Then
-          Dim strCol As String = b.NTSDbField.Substring(b.NTSDbField.IndexOf("."c) + 1)
-          CType(b, Control).DataBindings.Clear()
+        If oCampo IsNot Nothing AndAlso oCampo.NTSDbField.Contains(".") Then
+          Dim strCol As String = oCampo.NTSDbField.Substring(oCampo.NTSDbField.IndexOf("."c) + 1)
+          CType(oCampo, Control).DataBindings.Clear()
           ' The binding shows the value as it is added: nothing is written back meanwhile.
-          NTSBinding.ctlMostrato = CType(b, Control)
-          Dim bnd As Binding = CType(b, Control).DataBindings.Add(b.NTSProprietaBinding, dc, strCol, True, DataSourceUpdateMode.Never, "")
+          NTSBinding.ctlMostrato = CType(oCampo, Control)
+          Dim bnd As Binding = CType(oCampo, Control).DataBindings.Add(oCampo.NTSProprietaBinding, dc, strCol, True, DataSourceUpdateMode.Never, "")
           NTSBinding.ctlMostrato = Nothing
           bnd.DataSourceUpdateMode = DataSourceUpdateMode.OnPropertyChanged
           lstBinding.Add(bnd)

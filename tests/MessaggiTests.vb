@@ -174,14 +174,14 @@ Public Class MessaggiTests
       ctl.tlbSalva.PerformClick()
       Assert.Equal(1L, Ambiente.Leggi("SELECT count(*) FROM emails").Rows(0)(0))
       ctl.FindForm.Close()
-      Dim ctl2 As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=CaricaEmail", "dPar1=" & CInt(dt.Rows(0)(0)))
-      Assert.Equal("Da finire", ctl2.edEm_oggetto.Text)
-      Assert.Equal("alfa@cliente.example;", ctl2.edA.Text)
-      Assert.Equal("paolo@lead.example;", ctl2.edCc.Text)
-      Assert.Contains("Prima stesura", Testo(ctl2))
-      Assert.Equal(1, ctl2.arAllegati.Count)
-      Assert.Equal("nota interna", File.ReadAllText(CStr(ctl2.arAllegati(0))))
-      ctl2.FindForm.Close()
+      Dim ctlRiaperto As NTSXXWMAI = Ambiente.Apri(oMenu, "strParam=CaricaEmail", "dPar1=" & CInt(dt.Rows(0)(0)))
+      Assert.Equal("Da finire", ctlRiaperto.edEm_oggetto.Text)
+      Assert.Equal("alfa@cliente.example;", ctlRiaperto.edA.Text)
+      Assert.Equal("paolo@lead.example;", ctlRiaperto.edCc.Text)
+      Assert.Contains("Prima stesura", Testo(ctlRiaperto))
+      Assert.Equal(1, ctlRiaperto.arAllegati.Count)
+      Assert.Equal("nota interna", File.ReadAllText(CStr(ctlRiaperto.arAllegati(0))))
+      ctlRiaperto.FindForm.Close()
     Next
   End Sub
 
