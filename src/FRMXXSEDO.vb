@@ -39,7 +39,7 @@ Public Class FRMXXSEDO
     Public Overrides Sub InitColonne()
         grvOrdini.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000201, "Ordini"))
         or_anno.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000202, "Anno"), "0", 4, 0, 9999)
-        or_serie.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000203, "Serie"), 3, True)
+        or_serie.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000203, "Serie"), NTSXXWMAI.SerieMaxLen, True)
         or_numord.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000204, "Numero"), "0", 9, 0, 999999999)
         xx_data.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000205, "Data"), 0, True)
         xx_descr.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000206, "Conto"), 0, True)

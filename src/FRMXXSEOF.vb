@@ -40,7 +40,7 @@ Public Class FRMXXSEOF
     Public Overrides Sub InitColonne()
         grvOfferte.NTSSetParam(oMenu, oApp.Tr(Me, 130600000000000101, "Offerte"))
         of_anno.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000102, "Anno"), "0", 4, 0, 9999)
-        of_serie.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000103, "Serie"), 3, True)
+        of_serie.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000103, "Serie"), NTSXXWMAI.SerieMaxLen, True)
         of_numero.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000104, "Numero"), "0", 9, 0, 999999999)
         of_vers.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000105, "Versione"), "0", 9, 0, 999999999)
         xx_data.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000106, "Data"), 0, True)

@@ -47,7 +47,7 @@ Public Class FRMXXSESC
         sc_conto.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000302, "Conto"), "0", 9, 0, 999999999)
         xx_descr.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000303, "Descrizione"), 0, True)
         sc_anno.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000304, "Anno"), "0", 4, 0, 9999)
-        sc_serie.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000305, "Serie"), 3, True)
+        sc_serie.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000305, "Serie"), NTSXXWMAI.SerieMaxLen, True)
         sc_numero.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000306, "Numero"), "0", 9, 0, 999999999)
         sc_rata.NTSSetParamNUM(oMenu, oApp.Tr(Me, 130600000000000307, "Rata"), "0", 9, 0, 999999999)
         xx_datsca.NTSSetParamSTR(oMenu, oApp.Tr(Me, 130600000000000308, "Scadenza"), 0, True)
