@@ -100,8 +100,9 @@ Public Class FRMXXCOC1
 
     ''' <summary>
     ''' The references of the chosen type whose description contains the search text, or
-    ''' whose code is the search text. Every type gives the same columns: xx_codice, xx_descr and
-    ''' xx_email to show, and the keys xx_conto, xx_lead, xx_ogprogr and xx_opnome to link.
+    ''' whose code is the search text (an operator's code need only contain it). Every type gives
+    ''' the same columns: xx_codice, xx_descr and xx_email to show, and the keys xx_conto, xx_lead,
+    ''' xx_ogprogr and xx_opnome to link.
     ''' </summary>
     Protected Overrides Function Query() As String
         Select Case NTSCStr(cbTipo.SelectedValue)

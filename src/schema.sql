@@ -21,7 +21,7 @@ CREATE TABLE IF NOT EXISTS emails (
   em_idmsgest    VARCHAR(255) NOT NULL DEFAULT '',   -- Message-ID
   em_idmsgserver VARCHAR(255) NOT NULL DEFAULT '',   -- id on the mail server (received messages)
   em_mailserver  VARCHAR(255) NOT NULL DEFAULT '',   -- mailbox a received message arrived in
-  em_inrispa     VARCHAR(255) NOT NULL DEFAULT '',   -- Message-ID of the message this one answers
+  em_inrispa     VARCHAR(255) NOT NULL DEFAULT '',   -- Message-ID of the message this one answers or forwards
   em_meeting     VARCHAR(1)   NOT NULL DEFAULT 'N',
   em_useimap     VARCHAR(1)   NOT NULL DEFAULT 'N',
   -- linked document: type (combo of the composer, '-' none), year, series, number, version,
