@@ -144,19 +144,19 @@ Public Class FRMXXCOC1
     ''' associated parties). A contact keeps the account or lead it belongs to. The same reference
     ''' is not linked twice. emd_riga is one past the highest row number in use.
     ''' </summary>
-    Public Overridable Function AggiungiRiferimento(ByVal lConto As Integer, ByVal lLead As Integer, ByVal lOgprogr As Integer, ByVal strOpnome As String) As Boolean
+    Public Overridable Function AggiungiRiferimento(ByVal lConto As Integer, ByVal lLead As Integer, ByVal lOgprogr As Integer, ByVal strOpdest As String) As Boolean
         Dim dttDes As DataTable
         Dim drNew As DataRow
         Dim lRiga As Integer = 0
         Try
             dttDes = oCleWmai.dsShared.Tables("EMAILDES")
-            If strOpnome.Trim = "" Then strOpnome = " "
+            If strOpdest.Trim = "" Then strOpdest = " "
 
             For Each drDes As DataRow In dttDes.Select()
                 If NTSCInt(drDes("emd_riga")) >= lRiga Then lRiga = NTSCInt(drDes("emd_riga")) + 1
                 If NTSCStr(drDes("emd_tipodes")) = "B" AndAlso NTSCInt(drDes("emd_contodest")) = lConto _
                    AndAlso NTSCInt(drDes("emd_leaddest")) = lLead AndAlso NTSCInt(drDes("emd_ogprogr")) = lOgprogr _
-                   AndAlso NTSCStr(drDes("emd_opdest")).Trim = strOpnome.Trim Then
+                   AndAlso NTSCStr(drDes("emd_opdest")).Trim = strOpdest.Trim Then
                     oApp.MsgBoxErr(oApp.Tr(Me, 130600000000000416, "Riferimento gia' collegato all'e-mail"))
                     Return False
                 End If
@@ -171,7 +171,7 @@ Public Class FRMXXCOC1
             drNew("emd_contodest") = lConto
             drNew("emd_leaddest") = lLead
             drNew("emd_ogprogr") = lOgprogr
-            drNew("emd_opdest") = strOpnome
+            drNew("emd_opdest") = strOpdest
             drNew("emd_dest") = " "
             drNew("emd_nomedest") = " "
             dttDes.Rows.Add(drNew)

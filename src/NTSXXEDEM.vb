@@ -97,12 +97,12 @@ Public Class NTSXXEDEM
     End Sub
 
     ''' <summary>The plain text of the body; empty until a page has been loaded.</summary>
-    Public Overridable Sub TestoEmailSemplice(ByRef strText As String)
+    Public Overridable Sub TestoEmailSemplice(ByRef strTesto As String)
         Try
             If wbEmail.Document Is Nothing OrElse wbEmail.Document.Body Is Nothing Then
-                strText = ""
+                strTesto = ""
             Else
-                strText = NTSCStr(wbEmail.Document.Body.InnerText)
+                strTesto = NTSCStr(wbEmail.Document.Body.InnerText)
             End If
         Catch ex As Exception
             GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
