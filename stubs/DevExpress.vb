@@ -735,18 +735,7 @@ Namespace Global.DevExpress.XtraGrid.Columns
     Inherits Component
     Public Property Name As String = ""
     Public Property FieldName As String = ""
-    ''' <summary>The check box whose text the caption is.</summary>
-    Friend Owner As Control
-    Private strCaption As String = ""
-    Public Property Caption As String
-      Get
-        Return strCaption
-      End Get
-      Set(ByVal value As String)
-        strCaption = value
-        If Owner IsNot Nothing Then Owner.Text = value
-      End Set
-    End Property
+    Public Property Caption As String = ""
     Public Property Visible As Boolean = True
     Public Property VisibleIndex As Integer
     Public Property Width As Integer = 75

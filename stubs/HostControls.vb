@@ -1,4 +1,4 @@
-' Stand-in for the host ERP's NTS* controls, its child form FRM__CHIL and its user control base.
+' Stand-in for the host ERP's NTS* controls and its web browser control NTSWebBrowser.
 ' Plain replacements over the DevExpress replacement, doing what the module needs of them.
 Imports System.IO
 Imports DevExpress.XtraBars
