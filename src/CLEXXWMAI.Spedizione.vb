@@ -242,7 +242,7 @@ Namespace BEXXWMAI
         Catch ex As Exception
           CLN__STD.GestError(ex, Me, oApp.Tr(Me, 131100000000000302, "E-mail inviata ma non salvata"), oApp.InfoError, oApp.ErrorLogFile, True)
         End Try
-        ' The composer runs no Chiudi in this mode: its activities are generated here.
+        ' The composer does not go through Chiudi in this mode, so its activities are generated here.
         If Not bAttivitGenerate Then ThrowRemoteEvent(New NTSEventArgs("GeneraAttivit", ""))
         Return True
       Catch ex As Exception
