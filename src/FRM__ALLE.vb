@@ -224,7 +224,7 @@ Public Class FRM__ALLE
 			If CLN__STD.NTSCStr(grvAlle.NTSGetCurrentDataRow("xx_alle")).Split(":"c)(0) = "EMAIL" Then
 
 				oCallParams = New CLE__CLDP
-				oCallParams.dPar1 = CLN__STD.NTSCInt(CType(CLN__STD.NTSCStr(grvAlle.NTSGetCurrentDataRow("xx_alle")).Split(":"c)(1), Object))
+				oCallParams.dPar1 = CLN__STD.NTSCInt(CLN__STD.NTSCStr(grvAlle.NTSGetCurrentDataRow("xx_alle")).Split(":"c)(1))
 				oCallParams.bPar1 = True
 				oCallParams.bPar2 = True
 				oCallParams.bPar3 = True

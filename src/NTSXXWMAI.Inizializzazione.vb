@@ -39,7 +39,7 @@ Partial Public Class NTSXXWMAI
         ' use of ceEditor must be guarded by Not IsBis. Otherwise the two labels are disposed and
         ' set to Nothing instead, and the same guard applies to them the other way round.
         If CLN__STD.IsBis Then
-            CType(tlbHtml, DevExpress.XtraBars.BarCheckItem).Checked = False
+            tlbHtml.Checked = False
             ' The handler is called directly with Nothing as event arguments, so it must not read
             ' e.
             tlbHtml_CheckedChanged(tlbHtml, Nothing)

@@ -186,7 +186,7 @@ Partial Public Class NTSXXWMAI
             ' When no company is set yet, the parent form's current company is used both here and
             ' in the entity.
             If strDitta = "" Then
-                CType(oCleWmai, SytaVan.CLE__BASN).strDittaCorrente = oParent.DittaCorrente
+                oCleWmai.strDittaCorrente = oParent.DittaCorrente
                 strDitta = oParent.DittaCorrente
             End If
 
